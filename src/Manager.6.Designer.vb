@@ -1,0 +1,67 @@
+Partial Class Manager
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LBL_PriProtocol As System.Windows.Forms.Label
+    Friend WithEvents CB_PrimaryProtocol As System.Windows.Forms.ComboBox
+    Friend WithEvents GB_FreqGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents PNL_OTAbaud As System.Windows.Forms.Panel
+    Friend WithEvents UpdateOTA As System.Windows.Forms.CheckBox
+    Friend WithEvents LBL_AltProtocol As System.Windows.Forms.Label
+    Friend WithEvents CB_AlternateProtocol As System.Windows.Forms.ComboBox
+    Friend WithEvents PNL_RFpower As System.Windows.Forms.Panel
+    Friend WithEvents IOModeLabel As System.Windows.Forms.Label
+    Friend WithEvents IOModeCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents TechTableToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents resetATCTButton As System.Windows.Forms.Button
+    Friend WithEvents atctFixTime As System.Windows.Forms.TextBox
+    Friend WithEvents TerminalTab As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxCommchars As System.Windows.Forms.TextBox
+    Friend WithEvents TP_DART As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents LogoBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents RefComListBut As System.Windows.Forms.Button
+    Friend WithEvents TerminalColorControls As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BackgroundToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DARTTestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents TP_SCADA As System.Windows.Forms.TabPage
+    Friend WithEvents TP_Others As System.Windows.Forms.TabPage
+    Friend WithEvents GB_Paging As System.Windows.Forms.GroupBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents CB_PgRate As System.Windows.Forms.ComboBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents CB_PgDataFormat As System.Windows.Forms.ComboBox
+    Friend WithEvents UpdatePaging As System.Windows.Forms.CheckBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents RB_PgPMoff As System.Windows.Forms.CheckBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents MTB_PgCC1 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents MTB_PgCC2 As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents LBL_TechSeries As System.Windows.Forms.Label
+    Friend WithEvents TXBX_TechSeries As System.Windows.Forms.TextBox
+    Friend WithEvents BUT_TM_Exit As System.Windows.Forms.Button
+    Friend WithEvents BUT_TM_PPP As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents BUT_TM_ATVR As System.Windows.Forms.Button
+    Friend WithEvents BUT_TM_Paste As System.Windows.Forms.Button
+    Friend WithEvents CommTerminalWindowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LBL_FileName As System.Windows.Forms.Label
+    Friend WithEvents TXBX_NmeaMASK As System.Windows.Forms.TextBox
+    Friend WithEvents BUT_RR As System.Windows.Forms.Button
+    Friend WithEvents BUT_RT As System.Windows.Forms.Button
+    Friend WithEvents BUT_RX As System.Windows.Forms.Button
+    Private WithEvents FreqCMS As System.Windows.Forms.ContextMenuStrip
+End Class
