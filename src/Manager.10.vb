@@ -408,7 +408,7 @@ Partial Public Class Manager
                         'Assume that raido is now in new view, and 
                         'bring contorls back to default in this view.
                         '*********************************************
-                        AdvView = viewMODES.RadioRead
+                        MyAppSettings.AdvView = viewMODES.RadioRead
                         ' The RadioRead view and the product info box are switched on before the
                         ' reply is processed, so processing runs with the on-line view already
                         ' selected.
@@ -577,7 +577,7 @@ Partial Public Class Manager
 
                 'The next code is to prevent, in the case of X3 only, the state
                 'machine from putting done one banks vert, plus plus plus
-                AdvView = viewMODES.UnreadRadio
+                MyAppSettings.AdvView = viewMODES.UnreadRadio
 
             Case csSTATE.READY4COMMAND
                 '******************************************************************
@@ -592,7 +592,7 @@ Partial Public Class Manager
                 RetrieveGroup.Enabled = True
                 ConnectedInCommandMode = True
 
-                AdvView = viewMODES.RadioRead
+                MyAppSettings.AdvView = viewMODES.RadioRead
 
                 If ColorCollector.Contains("BGColor") = False Then
                     TerminalWindow.ShellTextBackColor = Color.FromArgb(255, 255, 128)
@@ -714,7 +714,7 @@ Partial Public Class Manager
                                 Else
                                     StatusTextTop.Text = "Radio Read failed."
                                     ShowSettingsGroupBoxs(False)
-                                    AdvView = viewMODES.UnreadRadio
+                                    MyAppSettings.AdvView = viewMODES.UnreadRadio
                                 End If
                             End If
                             ProgressBar2.Maximum = 5
@@ -970,7 +970,7 @@ Partial Public Class Manager
         ReadButton.Enabled = ConnectedInCommandMode
         StoreAllBut.Enabled = ConnectedInCommandMode
 
-        If ViewMode = viewMODES.EXPERT Then Butt_Defaults.Enabled = ConnectedInCommandMode
+        If MyAppSettings.ViewMode = viewMODES.EXPERT Then Butt_Defaults.Enabled = ConnectedInCommandMode
         OnLineButton.Enabled = True
 
         ' For each transport, the version and serial boxes follow ConnectedInCommandMode. The COM
@@ -1044,7 +1044,7 @@ Partial Public Class Manager
                 If LapTime1 > 50 Then
                     LapTime1 += 1
                 End If
-                Communications.ProcessNewData(buffer)
+                RadioManager.Communications.ProcessNewData(buffer)
                 LapTime2 = Now.Subtract(TimeAtStart).TotalMilliseconds
                 If MyBERT IsNot Nothing Then
                     MyBERT.AddNewBytes(buffer)

@@ -739,7 +739,7 @@ Partial Public Class Manager
             'ATXR1,ATXR2,ATXR3
             PutInCommandQueue("ATXR", CurrentRadio.RepeterEnabled.CommandProp)
 
-            If ViewMode = viewMODES.BASIC Then
+            If MyAppSettings.ViewMode = viewMODES.BASIC Then
                 CurrentRadio.SingleHop.Value = False
 
                 If CurrentRadio.RepeaterDelay IsNot Nothing Then
@@ -756,10 +756,10 @@ Partial Public Class Manager
             For z = 1 To RepeaterGrid.RowCount
 
                 'Convert the number to 4 digit hex BEFORE converting it to binary
-                s1 = Right("0000" & Trim(RepeaterGrid.Item(0, z - 1).Value), 4)
+                s1 = Strings.Right("0000" & Trim(RepeaterGrid.Item(0, z - 1).Value), 4)
                 ConvertMask(s1, S11, S12)
 
-                s1 = Right("0000" & Trim(RepeaterGrid.Item(1, z - 1).Value), 4)
+                s1 = Strings.Right("0000" & Trim(RepeaterGrid.Item(1, z - 1).Value), 4)
                 ConvertMask(s1, S21, S22)
 
 

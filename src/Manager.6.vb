@@ -403,8 +403,8 @@ Partial Public Class Manager
             LastStoreDirectory = SaveDialog1.FileName
             Dim found As Boolean = False
             While LastStoreDirectory.Length > 0 And Not found
-                If Right(LastStoreDirectory, 1) <> "\" Then
-                    LastStoreDirectory = Left(LastStoreDirectory, LastStoreDirectory.Length - 1)
+                If Strings.Right(LastStoreDirectory, 1) <> "\" Then
+                    LastStoreDirectory = Strings.Left(LastStoreDirectory, LastStoreDirectory.Length - 1)
                 Else
                     found = True
                 End If
@@ -642,9 +642,9 @@ Partial Public Class Manager
 
             ' Every entry is left-padded with zeros and cut to its last four characters: "7"
             ' becomes "0007", "12345" becomes "2345", and an empty cell becomes "0000".
-            workstring = Right("0000" & Trim(RepeaterGrid.Item(1, row - 1).Value), 4)
+            workstring = Strings.Right("0000" & Trim(RepeaterGrid.Item(1, row - 1).Value), 4)
             RepeaterGrid.Item(1, row - 1).Value = workstring
-            workstring = Right("0000" & Trim(RepeaterGrid.Item(0, row - 1).Value), 4)
+            workstring = Strings.Right("0000" & Trim(RepeaterGrid.Item(0, row - 1).Value), 4)
             RepeaterGrid.Item(0, row - 1).Value = workstring
         Next
 

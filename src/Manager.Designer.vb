@@ -51,4 +51,7 @@ Partial Class Manager
     Friend WithEvents TOIDlabel As System.Windows.Forms.Label
     Friend WithEvents TOIDbox As System.Windows.Forms.MaskedTextBox
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+
+    Private Sub InitializeComponent()
+    End Sub
 End Class

@@ -498,7 +498,7 @@ Public Class RepeaterSetting
         Catch ex As Exception
         End Try
     End Sub
-    Sub New(ByRef cmd As String, ByRef en As Boolean)
+    Sub New(ByRef cmd As String, Optional ByRef en As Boolean = False)
         Try
             TableEntries = New List(Of RepeaterTableLine)
             Command = cmd
