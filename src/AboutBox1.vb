@@ -1,3 +1,19 @@
-Public Class AboutBox1
-    Inherits Form
+Public NotInheritable Class AboutBox1
+
+    ''' <summary>
+    ''' Fills the labels from the assembly information through My.Application.Info.
+    ''' </summary>
+    Private Sub AboutBox1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Text = "About " & My.Application.Info.Title
+        Me.LabelProductName.Text = My.Application.Info.ProductName
+        Me.LabelVersion.Text = "Version " & My.Application.Info.Version.ToString
+        Me.LabelCopyright.Text = My.Application.Info.Copyright
+        Me.LabelCompanyName.Text = My.Application.Info.CompanyName
+        Me.TextBoxDescription.Text = My.Application.Info.Description
+    End Sub
+
+    Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
+        Me.Close()
+    End Sub
+
 End Class

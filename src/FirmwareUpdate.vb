@@ -64,7 +64,7 @@ Public Class FirmwareUpdate
     ''' phase and whenever the machine returns to idle.
     ''' </summary>
     Friend OperationalBaud As Integer = 9600
-    Friend Operationalbits As Integer = 98
+    Friend Operationalbits As Integer = 8
     Friend Operationalstop As Integer = 1
     Friend OperationalParity As String = "N"
 

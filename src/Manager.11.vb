@@ -586,7 +586,7 @@ Partial Public Class Manager
     ''' Makes the DART test window once and reuses it afterwards.
     ''' </summary>
     Private Sub DARTTestToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DARTTestToolStripMenuItem.Click
-        If m_DartTestForm Is Nothing Then m_DartTestForm = New DARTTestForm
+        If m_DartTestForm Is Nothing OrElse m_DartTestForm.IsDisposed Then m_DartTestForm = New DARTTestForm
         m_DartTestForm.Show()
     End Sub
 

@@ -175,11 +175,11 @@ Partial Public Class Manager
 
     End Sub
 
-    Private Sub MTB_PgCC1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MTB_PgCC1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MTB_PgCC1.TextChanged
         Me.UpdatePaging.Checked = True 'Set pageupdate if the text is touched
     End Sub
 
-    Private Sub MTB_PgCC2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MTB_PgCC2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MTB_PgCC2.TextChanged
         Me.UpdatePaging.Checked = True 'Set pageupdate if the text is touched
     End Sub
 
@@ -189,11 +189,11 @@ Partial Public Class Manager
     Private Sub RB_PgPMon_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub CB_PgDataFormat_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CB_PgDataFormat_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CB_PgDataFormat.SelectedIndexChanged
         Me.UpdatePaging.Checked = True 'Set pageupdate when touching the dataformat combobox
     End Sub
 
-    Private Sub CB_PgRate_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CB_PgRate_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CB_PgRate.SelectedIndexChanged
         Me.UpdatePaging.Checked = True 'set pageupdate when touching Datarate combobox
     End Sub
 
@@ -201,7 +201,7 @@ Partial Public Class Manager
     ''' Besides marking paging for update, checking power-off disables both masked code boxes and
     ''' unchecking enables them again.
     ''' </summary>
-    Private Sub RB_PgPMoff_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RB_PgPMoff_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RB_PgPMoff.CheckedChanged
         Me.UpdatePaging.Checked = True 'set pageupdate when Poweroff  RB is touched
         If RB_PgPMoff.Checked = True Then
             MTB_PgCC1.Enabled = False

@@ -446,7 +446,7 @@ Partial Public Class Manager
     End Sub
 
     Private Sub WMXToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WMXToolStripMenuItem.Click
-        WMXform.Show()
+        myWMXform.Show()
     End Sub
 
     Private Sub Manager_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDoubleClick
