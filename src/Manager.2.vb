@@ -228,10 +228,10 @@ Partial Public Class Manager
                 ' it ends in "_45.txt" and a new file name starts each day.
                 LogFilePath = Environ("USERPROFILE") & "\My Documents\" & CompanyName & "\"
                 logFilename = "RMlog_" & Now.Year & "_" & Now.DayOfYear & ".txt"
-                ManagerConfigFile = Environ("USERPROFILE") & "\My Documents\" & CompanyName & "\" & Application.ProductName & "\manager.ini"
-                ' Built from the My Documents special folder, while ManagerConfigFile above is
-                ' built from USERPROFILE; the directory created below is this one.
+                ' Built from the My Documents special folder; the directory created below is this
+                ' one, and the ini file lives in it.
                 ManagerDataDir = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\" & Application.ProductName & "\"
+                ManagerConfigFile = ManagerDataDir & "manager.ini"
                 LastStoreDirectory = ""
             Catch ex As Exception
             End Try

@@ -10,6 +10,8 @@ Public Class RadioHarness
     Public ReadOnly Radio As Process
     Public ReadOnly Port As Integer
     Public ReadOnly Form As Manager
+    ''' <summary>What the stand-in printed: each command line it took and its reply.</summary>
+    Public ReadOnly Log As New List(Of String)
 
     Public Sub New(ParamArray options As String())
         Dim info As New ProcessStartInfo("mono", "RadioStandIn.exe --port 0 " & String.Join(" ", options))
@@ -18,7 +20,17 @@ Public Class RadioHarness
         info.RedirectStandardOutput = True
         Radio = Process.Start(info)
         Port = CInt(Radio.StandardOutput.ReadLine().Split(":"c).Last())
-        Radio.BeginOutputReadLine()
+        Dim reader As New Threading.Thread(Sub()
+                                               Dim line As String = Radio.StandardOutput.ReadLine()
+                                               While line IsNot Nothing
+                                                   SyncLock Log
+                                                       Log.Add(line)
+                                                   End SyncLock
+                                                   line = Radio.StandardOutput.ReadLine()
+                                               End While
+                                           End Sub)
+        reader.IsBackground = True
+        reader.Start()
         Form = RadioManager.My.MyProject.Forms.Manager
         Form.Show()
         Form.ComPortList.SelectedItem = "TCP Client"
