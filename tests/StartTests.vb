@@ -54,4 +54,31 @@ Public Class StartTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' No serial device is here (Mono's SerialPort refuses a pseudo-terminal), so a COM name that
+    ''' LoadComPortBox would have listed is put in the list: its line settings reach the pipe, and
+    ''' the open fails back to IDLE.
+    ''' </summary>
+    <Fact>
+    Public Sub ComPortSettingsReachThePipeAndAMissingPortFallsBackToIdle()
+        Dim form As Manager = RadioManager.My.MyProject.Forms.Manager
+        form.Show()
+        form.ComPortList.Items.Add("COM77")
+        form.ComPortList.SelectedItem = "COM77"
+        form.COMBaudBox.SelectedItem = "19200"
+        form.ParityCombo.SelectedItem = "E"
+        form.StopUD.Value = 2
+        Assert.True(form.DiscoverButton.Visible)
+        Assert.Equal(CommunicationPipe.CommunicationMethod.COMport, form.MyCommPipe.MyCommMethod)
+        Assert.Equal("COM77", form.MyCommPipe.COMport)
+        Assert.Equal(19200, form.MyCommPipe.COMbaud)
+        Assert.Equal("E", form.MyCommPipe.COMparity)
+        Assert.Equal(2, form.MyCommPipe.COMstop)
+        form.OnLineButton.PerformClick()
+        Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.WAITING_TO_CONNECT, 2))
+        Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE, 10))
+        Assert.False(form.MyCommPipe.Connected())
+        form.Close()
+    End Sub
+
 End Class
