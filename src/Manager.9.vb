@@ -133,9 +133,10 @@ Partial Public Class Manager
     End Sub
     Private Sub UpdateFirmwareToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UpdateFirmwareToolStripMenuItem.Click
 
-        ' The three steps run in this order. If one step throws, the steps after it are skipped
+        ' The four steps run in this order. If one step throws, the steps after it are skipped
         ' and the exception is dropped without any message.
         Try
+            MyFirmwareUpdate.Show()
             MyFirmwareUpdate.InitializeForms()
             MyFirmwareUpdate.GetFileName()
             MyFirmwareUpdate.ReadBinFromFile()
