@@ -226,7 +226,7 @@ Partial Public Class Manager
             Try
                 ' The log name uses the year and the day of the year with no padding, so on day 45
                 ' it ends in "_45.txt" and a new file name starts each day.
-                LogFilePath = Environ("USERPROFILE") & "\My Documents\" & CompanyName & "\"
+                LogFilePath = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & CompanyName & "\"
                 logFilename = "RMlog_" & Now.Year & "_" & Now.DayOfYear & ".txt"
                 ' Built from the My Documents special folder; the directory created below is this
                 ' one, and the ini file lives in it.

@@ -276,7 +276,7 @@ Public Class WMXform
         S1 = ""
         GoodMsg.Source = ""
         For i = 0 To 11
-            GoodMsg.Source = GoodMsg.Source & Convert.ToChar(SourceID(i))
+            If SourceID(i) <> 0 Then GoodMsg.Source = GoodMsg.Source & Convert.ToChar(SourceID(i))
         Next
         GoodMsg.Destination = ""
         For i = 0 To MAX_ID_LEN
@@ -318,7 +318,7 @@ Public Class WMXform
 
 
         S = ""
-        For i = 0 To RxDataLength
+        For i = 0 To RxDataLength - 1
             S = S & Convert.ToChar(RXdataBytes(i))
         Next
 
@@ -424,7 +424,7 @@ Public Class WMXform
             logPackage = New ExcelPackage(New FileInfo(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) + "\test.xlsx"))
         End If
         If logWorksheet Is Nothing Then
-            logWorksheet = logPackage.Workbook.Worksheets.Add("Log")
+            logWorksheet = If(logPackage.Workbook.Worksheets("Log"), logPackage.Workbook.Worksheets.Add("Log"))
             logWorksheet.Cells(1, 1).Value = "Message Number"
             logWorksheet.Cells(1, 2).Value = "Message Number From This Source"
             logWorksheet.Cells(1, 3).Value = "Source"
