@@ -225,9 +225,9 @@ Partial Public Class Manager
     Private Sub TerminalWindow_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TerminalWindow.KeyUp
     End Sub
 
-    Private Sub settingComparisonMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If SettingCompareWindow Is Nothing Then SettingCompareWindow = New SettingCompare()
-        SettingCompare.Show()
+    Private Sub settingComparisonMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SettingComparisonMenuItem.Click
+        If SettingCompareWindow Is Nothing OrElse SettingCompareWindow.IsDisposed Then SettingCompareWindow = New SettingCompare()
+        SettingCompareWindow.Show()
     End Sub
 
     Private Sub TechTableToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TechTableToolStripMenuItem.Click

@@ -51,6 +51,7 @@ Partial Class Manager
     Friend WithEvents TOIDlabel As System.Windows.Forms.Label
     Friend WithEvents TOIDbox As System.Windows.Forms.MaskedTextBox
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents SettingComparisonMenuItem As System.Windows.Forms.ToolStripMenuItem
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -74,6 +75,7 @@ Partial Class Manager
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SettingComparisonMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.WMXMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem()
         Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -498,7 +500,7 @@ Partial Class Manager
         '
         'ToolStripMenuItem1
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripMenuItem3, Me.WMXMenuItem, Me.ToolStripMenuItem5, Me.FileToolStripMenuItem, Me.ToolStripMenuItem6})
+        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.ToolStripMenuItem3, Me.SettingComparisonMenuItem, Me.WMXMenuItem, Me.ToolStripMenuItem5, Me.FileToolStripMenuItem, Me.ToolStripMenuItem6})
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Text = "&File"
         '
@@ -511,6 +513,11 @@ Partial Class Manager
         '
         Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
         Me.ToolStripMenuItem3.Text = "&Save Radio Setup..."
+        '
+        'SettingComparisonMenuItem
+        '
+        Me.SettingComparisonMenuItem.Name = "SettingComparisonMenuItem"
+        Me.SettingComparisonMenuItem.Text = "&Compare Radio Setup..."
         '
         'WMXMenuItem
         '

@@ -61,7 +61,7 @@ Public Class SettingCompare
                 With settingCompareGridView.Rows(0)
                     .Cells("settingName").Value = var.Name
                     If Not varValue Is Nothing Then
-                        .Cells("fileSetting").Value = varValue.ToString
+                        .Cells("fileSetting").Value = varValue.Value
                     Else
                         ' A null setting field still gets a row with its name, and its file cell
                         ' is grayed.

@@ -961,6 +961,8 @@ Module Subs
                 Fb = New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
                 mtb.DataBindings.Add(Fb)
                 mtb.Mask = "##########"
+                ' A blank prompt: Mono keeps the prompt in Text, where the Integer binding cannot parse it.
+                mtb.PromptChar = " "c
 
                 If fl.MinVersion.Trim.Length > 0 Then
                     If Not VersionIsAtLeast(fl.MinVersion) Then

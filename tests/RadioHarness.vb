@@ -56,6 +56,22 @@ Public Class RadioHarness
         Return condition()
     End Function
 
+    ''' <summary>
+    ''' Answers the next modal window the program opens as a user would: types fileName, if given,
+    ''' into a file dialog's name box, then presses the button with that caption.
+    ''' </summary>
+    Public Shared Sub AnswerDialog(ByVal button As String, Optional ByVal fileName As String = Nothing)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
+                               If dialog Is Nothing Then Exit Sub
+                               t.Stop()
+                               If fileName IsNot Nothing Then dialog.Controls.OfType(Of ComboBox).Last(Function(c) c.GetType Is GetType(ComboBox)).Text = fileName
+                               dialog.Controls.OfType(Of Button).First(Function(b) b.Text = button).PerformClick()
+                           End Sub
+        t.Start()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Form.Close()
         Application.DoEvents()
