@@ -348,7 +348,9 @@ Partial Public Class Manager
             MyTerminal.Clear()
 
             ' The model combo's selected index is passed as the radio to read. CurrentOperation is
-            ' set to RADIO_READ only after the reads have been queued.
+            ' set to RADIO_READ only after the reads have been queued. The settings groups are
+            ' shown first: a bound control passes a read value on to the model only once shown.
+            ShowSettingsGroupBoxs(True)
             ReadAllSettings(ModelNumBox.SelectedIndex)
             ClearUpdateChecks()
 

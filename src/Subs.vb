@@ -777,6 +777,7 @@ Module Subs
                 WinObj.Enabled = True
             End If
 
+            For Each b As Binding In WinObj.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next     ' Mono keeps a removed binding writing to its old source
             WinObj.DataBindings.Clear()
 
             Dim Fb As Binding
@@ -916,12 +917,13 @@ Module Subs
     Public Sub InitializeHexTextBox(ByRef mtb As MaskedTextBox, ByRef fl As HexSetting)
         'Manages masked HEX text box control to Hex type features.
         Try
+            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next     ' Mono keeps a removed binding writing to its old source
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
+                mtb.Mask = "aaaa"
                 Fb = New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
                 mtb.DataBindings.Add(Fb)
-                mtb.Mask = "aaaa"
 
                 If fl.MinVersion.Trim.Length > 0 Then
                     If Not VersionIsAtLeast(fl.MinVersion) Then
@@ -955,12 +957,13 @@ Module Subs
     Public Sub InitializeMaskedTextBox(ByRef mtb As MaskedTextBox, ByRef fl As IntegerFeature)
         'Manages masked text box control to an integer- decimal value.
         Try
+            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next     ' Mono keeps a removed binding writing to its old source
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
+                mtb.Mask = "##########"
                 Fb = New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
                 mtb.DataBindings.Add(Fb)
-                mtb.Mask = "##########"
 
                 If fl.MinVersion.Trim.Length > 0 Then
                     If Not VersionIsAtLeast(fl.MinVersion) Then
