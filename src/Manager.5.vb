@@ -116,7 +116,6 @@ Partial Public Class Manager
         TerminalWindow.Clear()
 
         Declarations.Successful = True
-        CurrentOperation = OPERATIONS.RADIO_WRITE
 
         If Update1.Checked = True Then
 
@@ -257,8 +256,8 @@ Partial Public Class Manager
         End If
 
 
-        ' CurrentOperation was set to RADIO_WRITE on entry, so it is reset to NONE when nothing
-        ' was queued.
+        ' CurrentOperation becomes RADIO_WRITE only as a group is queued, so the state machine
+        ' does not report a write while a message box is up; it is NONE when nothing was queued.
         If Update = False Then
             MsgBox("Nothing was selected for update. Click the UPDATE box or edit a parameter.")
             CurrentOperation = OPERATIONS.NONE
