@@ -111,12 +111,13 @@ Public Class CommandModeTests
 
     <Fact>
     Public Sub ReadAllFillsBoxesAndFrequencyTree()
-        Using link As New RadioHarness("--set", "ATMY=BEEF", "--set", "ATGP=3", "--set", "ATPO=50", "--set", "ATR3=35")
+        Using link As New RadioHarness("--set", "ATMY=BEEF", "--set", "ATGP=3", "--set", "ATPO=50", "--set", "ATR3=35", "--set", "ATJF=3000")
             Read(link)
             Dim f As Manager = link.Form
             Assert.Equal("BEEF", f.MyIDBox.Text)
             Assert.Equal(3D, f.GroupNum.Value)
             Assert.Equal(35D, f.SerTimeout.Value)
+            Assert.Equal(3000D, f.CTSthresholdUD.Value)
             Assert.Equal(50, CurrentRadio.RFpowerSetting.Value)
             Assert.Equal("VHF", f.BandBox.Text)
             Assert.Equal("154.6", f.FreqTree.Nodes(4).Nodes(0).Text)
