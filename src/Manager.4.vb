@@ -345,7 +345,6 @@ Partial Public Class Manager
             Case "ATPO"
                 If lenparm > 0 And intvalue >= PowerOutputSetting.Minimum And intvalue <= PowerOutputSetting.Maximum Then
                     PowerOutputSetting.Value = intvalue
-                    CurrentRadio.RFpowerSetting.Value = intvalue
                 End If
             Case "ATR3"  ' set the serial timeout.
                 If lenparm > 0 Then

@@ -347,9 +347,10 @@ Partial Public Class Manager
             MyTerminal.Clear()
 
             ' The model combo's selected index is passed as the radio to read. CurrentOperation is
-            ' set to RADIO_READ only after the reads have been queued. The settings groups are
-            ' shown first: a bound control passes a read value on to the model only once shown.
-            ShowSettingsGroupBoxs(True)
+            ' set to RADIO_READ only after the reads have been queued. The settings controls get
+            ' their handles first: a bound control passes a read value on to the model only once
+            ' its handle exists, and most sit in groups or on tabs not shown yet.
+            CreateHandles(TC_Interaction)
             ReadAllSettings(ModelNumBox.SelectedIndex)
             ClearUpdateChecks()
 
@@ -359,6 +360,16 @@ Partial Public Class Manager
         Catch ex As Exception
            
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Creates the window handle of the control and of every control inside it, shown or not.
+    ''' </summary>
+    Private Sub CreateHandles(ByVal c As Control)
+        Dim h As IntPtr = c.Handle
+        For Each child As Control In c.Controls
+            CreateHandles(child)
+        Next
     End Sub
 
     Private Sub ChannelNumber_ValueChanged(sender As System.Object, e As System.EventArgs) Handles ChannelNumber.ValueChanged
