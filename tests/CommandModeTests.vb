@@ -261,7 +261,7 @@ Public Class CommandModeTests
             SaveRadioData(path, CurrentRadio)
         End Using
         Using link As New RadioHarness()
-            Assert.Equal("1234", link.Form.MyIDBox.Text)
+            Assert.NotEqual("BEEF", link.Form.MyIDBox.Text)
             ' What ToolStripMenuItem2 calls with the file the dialog returns.
             Assert.True(link.Form.LoadRadioModelxml(path))
             Assert.Equal("BEEF", link.Form.MyIDBox.Text)

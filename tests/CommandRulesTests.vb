@@ -16,6 +16,7 @@ Public Class CommandRulesTests
     Private Shared Function ShownManager() As Manager
         Dim form As Manager = RadioManager.My.MyProject.Forms.Manager
         form.Show()
+        form.ChangeRadioModel("RV-M7")
         Return form
     End Function
 
