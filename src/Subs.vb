@@ -777,7 +777,9 @@ Module Subs
                 WinObj.Enabled = True
             End If
 
-            For Each b As Binding In WinObj.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next     ' Mono keeps a removed binding writing to its old source
+            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
+            ' old setting, so it is stopped first, before the range changes below.
+            For Each b As Binding In WinObj.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
             WinObj.DataBindings.Clear()
 
             Dim Fb As Binding
@@ -917,7 +919,10 @@ Module Subs
     Public Sub InitializeHexTextBox(ByRef mtb As MaskedTextBox, ByRef fl As HexSetting)
         'Manages masked HEX text box control to Hex type features.
         Try
-            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next     ' Mono keeps a removed binding writing to its old source
+            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
+            ' old setting, so it is stopped first; the mask, whose setting clears the text, goes
+            ' on before the new binding.
+            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
@@ -957,7 +962,10 @@ Module Subs
     Public Sub InitializeMaskedTextBox(ByRef mtb As MaskedTextBox, ByRef fl As IntegerFeature)
         'Manages masked text box control to an integer- decimal value.
         Try
-            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next     ' Mono keeps a removed binding writing to its old source
+            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
+            ' old setting, so it is stopped first; the mask, whose setting clears the text, goes
+            ' on before the new binding.
+            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
