@@ -116,7 +116,6 @@ Partial Public Class Manager
         TerminalWindow.Clear()
 
         Declarations.Successful = True
-        CurrentOperation = OPERATIONS.RADIO_WRITE
 
         If Update1.Checked = True Then
 
@@ -257,8 +256,8 @@ Partial Public Class Manager
         End If
 
 
-        ' CurrentOperation was set to RADIO_WRITE on entry, so it is reset to NONE when nothing
-        ' was queued.
+        ' CurrentOperation becomes RADIO_WRITE only as a group is queued, so the state machine
+        ' does not report a write while a message box is up; it is NONE when nothing was queued.
         If Update = False Then
             MsgBox("Nothing was selected for update. Click the UPDATE box or edit a parameter.")
             CurrentOperation = OPERATIONS.NONE
@@ -348,7 +347,10 @@ Partial Public Class Manager
             MyTerminal.Clear()
 
             ' The model combo's selected index is passed as the radio to read. CurrentOperation is
-            ' set to RADIO_READ only after the reads have been queued.
+            ' set to RADIO_READ only after the reads have been queued. The settings controls get
+            ' their handles first: a bound control passes a read value on to the model only once
+            ' its handle exists, and most sit in groups or on tabs not shown yet.
+            CreateHandles(TC_Interaction)
             ReadAllSettings(ModelNumBox.SelectedIndex)
             ClearUpdateChecks()
 
@@ -358,6 +360,16 @@ Partial Public Class Manager
         Catch ex As Exception
            
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Creates the window handle of the control and of every control inside it, shown or not.
+    ''' </summary>
+    Private Sub CreateHandles(ByVal c As Control)
+        Dim h As IntPtr = c.Handle
+        For Each child As Control In c.Controls
+            CreateHandles(child)
+        Next
     End Sub
 
     Private Sub ChannelNumber_ValueChanged(sender As System.Object, e As System.EventArgs) Handles ChannelNumber.ValueChanged

@@ -777,6 +777,9 @@ Module Subs
                 WinObj.Enabled = True
             End If
 
+            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
+            ' old setting, so it is stopped first, before the range changes below.
+            For Each b As Binding In WinObj.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
             WinObj.DataBindings.Clear()
 
             Dim Fb As Binding
@@ -916,12 +919,16 @@ Module Subs
     Public Sub InitializeHexTextBox(ByRef mtb As MaskedTextBox, ByRef fl As HexSetting)
         'Manages masked HEX text box control to Hex type features.
         Try
+            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
+            ' old setting, so it is stopped first; the mask, whose setting clears the text, goes
+            ' on before the new binding.
+            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
+                mtb.Mask = "aaaa"
                 Fb = New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
                 mtb.DataBindings.Add(Fb)
-                mtb.Mask = "aaaa"
 
                 If fl.MinVersion.Trim.Length > 0 Then
                     If Not VersionIsAtLeast(fl.MinVersion) Then
@@ -955,14 +962,18 @@ Module Subs
     Public Sub InitializeMaskedTextBox(ByRef mtb As MaskedTextBox, ByRef fl As IntegerFeature)
         'Manages masked text box control to an integer- decimal value.
         Try
+            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
+            ' old setting, so it is stopped first; the mask, whose setting clears the text, goes
+            ' on before the new binding.
+            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
-                Fb = New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
-                mtb.DataBindings.Add(Fb)
                 mtb.Mask = "##########"
                 ' A blank prompt: Mono keeps the prompt in Text, where the Integer binding cannot parse it.
                 mtb.PromptChar = " "c
+                Fb = New Binding("Text", fl, "ValueProperty", True, DataSourceUpdateMode.OnPropertyChanged)
+                mtb.DataBindings.Add(Fb)
 
                 If fl.MinVersion.Trim.Length > 0 Then
                     If Not VersionIsAtLeast(fl.MinVersion) Then

@@ -31,6 +31,7 @@ Public Class RadioHarness
                                            End Sub)
         reader.IsBackground = True
         reader.Start()
+        ComState = csSTATE.IDLE    ' as at a program start; a closed Manager leaves its last state
         Form = RadioManager.My.MyProject.Forms.Manager
         Form.Show()
         Form.ComPortList.SelectedItem = "TCP Client"
