@@ -777,9 +777,7 @@ Module Subs
                 WinObj.Enabled = True
             End If
 
-            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
-            ' old setting, so it is stopped first, before the range changes below.
-            For Each b As Binding In WinObj.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
+            StopBindings(WinObj)    ' before the range changes below
             WinObj.DataBindings.Clear()
 
             Dim Fb As Binding
@@ -911,6 +909,16 @@ Module Subs
     End Function
 
     ''' <summary>
+    ''' Under Mono a removed binding stays hooked to its control and goes on writing to its old
+    ''' setting, so each is stopped before the control's bindings are cleared.
+    ''' </summary>
+    Sub StopBindings(ByVal ctl As Control)
+        For Each b As Binding In ctl.DataBindings
+            b.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Binds the box's Text to the HexSetting's ValueProperty with formatting on; the mask "aaaa"
     ''' admits up to four optional letters or digits. Too-old firmware keeps the box visible but
     ''' disabled, though an expert-only setting is still hidden in basic view; a Nothing setting
@@ -919,10 +927,9 @@ Module Subs
     Public Sub InitializeHexTextBox(ByRef mtb As MaskedTextBox, ByRef fl As HexSetting)
         'Manages masked HEX text box control to Hex type features.
         Try
-            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
-            ' old setting, so it is stopped first; the mask, whose setting clears the text, goes
-            ' on before the new binding.
-            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
+            ' The old binding is stopped first; the mask, whose setting clears the text, goes on
+            ' before the new binding.
+            StopBindings(mtb)
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
@@ -962,10 +969,9 @@ Module Subs
     Public Sub InitializeMaskedTextBox(ByRef mtb As MaskedTextBox, ByRef fl As IntegerFeature)
         'Manages masked text box control to an integer- decimal value.
         Try
-            ' Under Mono a removed binding stays hooked to the control and goes on writing to its
-            ' old setting, so it is stopped first; the mask, whose setting clears the text, goes
-            ' on before the new binding.
-            For Each b As Binding In mtb.DataBindings : b.DataSourceUpdateMode = DataSourceUpdateMode.Never : Next
+            ' The old binding is stopped first; the mask, whose setting clears the text, goes on
+            ' before the new binding.
+            StopBindings(mtb)
             mtb.DataBindings.Clear()
             If fl IsNot Nothing Then
                 Dim Fb As Binding
