@@ -251,8 +251,33 @@ Public Class Xmodem
     End Sub
 
     ''' <summary>
-    ''' The transfer thread. Each block, and then the EOT, goes again on NAK or time-out, up to
-    ''' MAXRETRIES times; a CAN from the receiver ends the transfer at once.
+    ''' Writes with send until the receiver ACKs, sending again on NAK or time-out, and returns
+    ''' ACK. A cancel (STOPPED) or the receiver's CAN ends the transfer and is returned; after
+    ''' MAXRETRIES errors TIMEDOUT is returned for the caller to end it.
+    ''' </summary>
+    Private Function SendUntilAck(ByVal send As Action) As Integer
+        For tries As Integer = 1 To MAXRETRIES
+            send()
+            Dim r As Integer = WaitFor(ReplyTimeout, ACK, NAK, CAN)
+            Select Case r
+                Case ACK
+                    Return ACK
+                Case STOPPED
+                    SendCancel("Cancelled")
+                    Return r
+                Case CAN
+                    SetState(XStates.CANCELLED)
+                    StatusText = "Cancelled by receiver"
+                    Return r
+            End Select
+            TotalBlockErrors += 1
+        Next
+        Return TIMEDOUT
+    End Function
+
+    ''' <summary>
+    ''' The transfer thread: the receiver's start request, then each block and the EOT through
+    ''' SendUntilAck.
     ''' </summary>
     Private Sub Transfer(ByVal data() As Byte, ByVal count As Integer)
         Try
@@ -282,28 +307,12 @@ Public Class Xmodem
             Dim blocknum As Byte = 1
             While offset < count
                 Dim blk() As Byte = MakeBlock(data, offset, count, blocknum, size, usecrc)
-                Dim tries As Integer = 0
-                Do
-                    ByteArrayWriteFunction(blk, blk.Length)
-                    r = WaitFor(ReplyTimeout, ACK, NAK, CAN)
-                    If r = ACK Then Exit Do
-                    If r = STOPPED Then
-                        SendCancel("Cancelled")
-                        Exit Sub
-                    End If
-                    If r = CAN Then
-                        SetState(XStates.CANCELLED)
-                        StatusText = "Cancelled by receiver"
-                        Exit Sub
-                    End If
-                    TotalBlockErrors += 1
-                    tries += 1
-                    If tries >= MAXRETRIES Then
-                        SendCancel("Failed. Too many errors on block " + TotalBlocksSent.ToString)
-                        SetState(XStates.FAILED)
-                        Exit Sub
-                    End If
-                Loop
+                r = SendUntilAck(Sub() ByteArrayWriteFunction(blk, blk.Length))
+                If r = TIMEDOUT Then
+                    SendCancel("Failed. Too many errors on block " + TotalBlocksSent.ToString)
+                    SetState(XStates.FAILED)
+                End If
+                If r <> ACK Then Exit Sub
                 offset += size
                 blocknum = (blocknum + 1) And &HFF
                 TotalBlocksSent += 1
@@ -312,28 +321,12 @@ Public Class Xmodem
             End While
 
             SetState(XStates.SENDEOT)
-            Dim eottries As Integer = 0
-            Do
-                ChWriteFunction(Chr(EOT))
-                r = WaitFor(ReplyTimeout, ACK, NAK, CAN)
-                If r = ACK Then Exit Do
-                If r = STOPPED Then
-                    SendCancel("Cancelled")
-                    Exit Sub
-                End If
-                If r = CAN Then
-                    SetState(XStates.CANCELLED)
-                    StatusText = "Cancelled by receiver"
-                    Exit Sub
-                End If
-                TotalBlockErrors += 1
-                eottries += 1
-                If eottries >= MAXRETRIES Then
-                    SetState(XStates.FAILED)
-                    StatusText = "Failed. No reply to EOT"
-                    Exit Sub
-                End If
-            Loop
+            r = SendUntilAck(Sub() ChWriteFunction(Chr(EOT)))
+            If r = TIMEDOUT Then
+                SetState(XStates.FAILED)
+                StatusText = "Failed. No reply to EOT"
+            End If
+            If r <> ACK Then Exit Sub
             PersentDone = 100
             SetState(XStates.DONE)
             StatusText = "Transfer complete"
