@@ -566,6 +566,9 @@ Partial Public Class Manager
                     RSSIval.Enabled = True
                 End If
 
+            Case "ATFR" ' the receive frequency read back, in MHz; the band scope's channel mode shows it
+                If lenparm > 0 Then LastRXfreq = Val(ParmS) * 1000000
+
             Case "+++"
 
             Case "CALVALUE"

@@ -48,6 +48,21 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub BandScopeInChannelModeShowsEachChannelsFrequency()
+        Using link As New RadioHarness()
+            ReadRadio(link)
+            RadioHarness.AnswerDialog("OK")
+            link.Form.BandScopeButton.PerformClick()
+            Dim scope As Spectrum = RadioManager.My.MyProject.Forms.Spectrum
+            scope.Channelized.Checked = True
+            scope.Button1.PerformClick()
+            ' Slot 0 is channel 1; its frequency comes from the radio's ATFR reply.
+            Assert.True(RadioHarness.Pump(Function() scope.MarkerLabel.Text.StartsWith("151.625MHz"), 20))
+            scope.ExitButton.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TechTableSendsParameterAndValueAndSavesTheTableThatLoadReadsBack()
         File.Delete("DataGridSettings.xml")
         Using link As New RadioHarness()
