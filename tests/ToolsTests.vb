@@ -55,6 +55,8 @@ Public Class ToolsTests
             link.Form.BandScopeButton.PerformClick()
             Dim scope As Spectrum = RadioManager.My.MyProject.Forms.Spectrum
             scope.Channelized.Checked = True
+            ' A scope left sweeping when it was last closed still shows Stop: stopped first.
+            If scope.Button1.Text = "Stop" Then scope.Button1.PerformClick()
             scope.Button1.PerformClick()
             ' Slot 0 is channel 1; its frequency comes from the radio's ATFR reply.
             Assert.True(RadioHarness.Pump(Function() scope.MarkerLabel.Text.StartsWith("151.625MHz"), 20))
