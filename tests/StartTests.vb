@@ -29,6 +29,7 @@ Public Class StartTests
         form.ViewMenuItem.ShowDropDown()
         Assert.Equal(Manager.viewMODES.EXPERT, Manager.MyAppSettings.ViewMode)
         Assert.True(form.BERTToolStripMenuItem.Available)
+        form.ViewMenuItem.HideDropDown()
         form.Close()
     End Sub
 
