@@ -530,8 +530,11 @@ Public Class CommunicationPipe
             SerPort.Handshake = Handshake.None
             SerPort.Encoding = Encoding.Default
             ' A ParityReplace of 0 turns off byte replacement on parity errors, so bad bytes reach
-            ' the reader unchanged.
-            SerPort.ParityReplace = 0
+            ' the reader unchanged. Mono does not implement this setter; the port opens without it.
+            Try
+                SerPort.ParityReplace = 0
+            Catch ex As NotImplementedException
+            End Try
             AddHandler SerPort.ErrorReceived, AddressOf SerialPort1_ErrorReceived
             SerPort.WriteTimeout = 1000
 

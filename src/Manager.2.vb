@@ -275,7 +275,10 @@ Partial Public Class Manager
             ' A negative result from PositionCombo is treated as "not found": if the saved port is
             ' not in the list, the first listed port is selected and stored back in ManagerIOport;
             ' with an empty list, ManagerIOport is left as it is.
-            If PositionCombo(ComPortList, ManagerIOport) < 0 And ComPortList.Items.Count > 0 Then       ''Make sure that some port is actually selected and use that port
+            ' A TCP client link named by manager.ini's CommMode is shown and used again.
+            If MyCommPipe.MyCommMethod = CommunicationPipe.CommunicationMethod.TCPclient Then
+                ComPortList.SelectedItem = TCPCLIENT_TXT
+            ElseIf PositionCombo(ComPortList, ManagerIOport) < 0 And ComPortList.Items.Count > 0 Then       ''Make sure that some port is actually selected and use that port
                 ComPortList.SelectedIndex = 0
                 ManagerIOport = ComPortList.SelectedItem
             End If

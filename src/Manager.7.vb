@@ -574,6 +574,8 @@ Partial Public Class Manager
                 End If
             End If
         End If
+        ' manager.ini's CommMode line, read back at the next start
+        ManagerCommMode = MyCommPipe.MyCommMethod.ToString
 
     End Sub
     ''' <summary>

@@ -277,12 +277,15 @@ Public Class CommandModeTests
         Using link As New RadioHarness()
             port = link.Port
         End Using
+        Assert.Contains("CommMode, TCPclient", File.ReadAllLines(ManagerConfigFile))
         HostIPaddress = ""
         HostPortNumber = 2
         Dim form As Manager = RadioManager.My.MyProject.Forms.Manager
         form.Show()
         Assert.Equal("127.0.0.1", HostIPaddress)
         Assert.Equal(port, HostPortNumber)
+        Assert.Equal("TCP Client", form.ComPortList.SelectedItem)
+        Assert.Equal(CommunicationPipe.CommunicationMethod.TCPclient, form.MyCommPipe.MyCommMethod)
         form.Close()
     End Sub
 
