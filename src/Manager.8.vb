@@ -37,7 +37,11 @@ Partial Public Class Manager
   End Sub
 
   Private Sub ExpertToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpertToolStripMenuItem.Click
+    Try
+      MyAppSettings.ViewMode = viewMODES.EXPERT
+    Catch ex As Exception
 
+    End Try
   End Sub
 
   ''' <summary>

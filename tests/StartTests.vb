@@ -30,6 +30,9 @@ Public Class StartTests
         Assert.Equal(Manager.viewMODES.EXPERT, Manager.MyAppSettings.ViewMode)
         Assert.True(form.BERTToolStripMenuItem.Available)
         form.ViewMenuItem.HideDropDown()
+        form.BasicToolStripMenuItem.PerformClick()
+        form.ExpertToolStripMenuItem.PerformClick()
+        Assert.Equal(Manager.viewMODES.EXPERT, Manager.MyAppSettings.ViewMode)
         form.Close()
     End Sub
 
