@@ -309,7 +309,7 @@ Partial Public Class Manager
     ''' Both help menu items open the file named in HelpProvider1.HelpNamespace: this one at its
     ''' contents, the next one at its index.
     ''' </summary>
-    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
+    Private Sub ContentsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click, HelpContentsMenuItem.Click
         System.Windows.Forms.Help.ShowHelp(Me, HelpProvider1.HelpNamespace)
 
     End Sub

@@ -3493,6 +3493,10 @@ Partial Class Manager
         Me.FreqCMS.Name = "FreqCMS"
         Me.FreqCMS.Size = New System.Drawing.Size(61, 4)
         '
+        'HelpProvider1
+        '
+        Me.HelpProvider1.HelpNamespace = "RadioManager.htm"
+        '
         'Manager
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)

@@ -49,6 +49,29 @@ Public Class StartTests
         form.Close()
     End Sub
 
+    ''' <summary>
+    ''' Help > Contents and Help > More > Contents hand the help file beside the program to the viewer
+    ''' Mono runs (MONO_HELP_VIEWER), here a script that writes down what it was given.
+    ''' </summary>
+    <Fact>
+    Public Sub HelpContentsOpenTheHelpFileBesideTheProgram()
+        Dim opened As String = Path.GetTempFileName
+        File.WriteAllText(opened & ".sh", "#!/bin/sh" & vbLf & "echo ""$1"" >> " & opened & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & opened & ".sh").WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", opened & ".sh")
+        Dim form As Manager = RadioManager.My.MyProject.Forms.Manager
+        form.Show()
+        form.HelpContentsMenuItem.PerformClick()
+        form.ContentsToolStripMenuItem.PerformClick()
+        Assert.True(RadioHarness.Pump(Function() File.ReadAllLines(opened).Length = 2, 5))
+        Assert.All(File.ReadAllLines(opened), Sub(l) Assert.Equal(form.HelpProvider1.HelpNamespace, l))
+        Assert.True(File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, form.HelpProvider1.HelpNamespace)))
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+        form.Close()
+        File.Delete(opened & ".sh")
+        File.Delete(opened)
+    End Sub
+
     <Fact>
     Public Sub MyIPAddressesListsThisMachinesIPv4Addresses()
         Dim addresses As ArrayList = TelnetServer.FindMyIPv4List()
