@@ -125,7 +125,7 @@ Public Class TelnetClient
         'We should write the data that was passed into us
 
         Try
-            Dim bytData() As Byte = System.Text.Encoding.UTF8.GetBytes(s)
+            Dim bytData() As Byte = System.Text.Encoding.GetEncoding(28591).GetBytes(s)
 
             'Enqueue the data into our outbound buffer 
             Dim SyncObject As Object = OutQ.SyncRoot

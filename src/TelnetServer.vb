@@ -139,13 +139,13 @@ Public Class TelnetServer
     End Function
 
     ''' <summary>
-    ''' The whole string is encoded as UTF-8 and queued as one chunk, so the worker sends it in a
-    ''' single stream write.
+    ''' The whole string is encoded one byte per character (code page 28591) and queued as one chunk,
+    ''' so the worker sends it in a single stream write.
     ''' </summary>
     Public Function Write(ByRef s As String) As Boolean
         'function to write TCP/IP data to remote device
         Try
-            Dim b() As Byte = System.Text.Encoding.UTF8.GetBytes(s)
+            Dim b() As Byte = System.Text.Encoding.GetEncoding(28591).GetBytes(s)
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
