@@ -796,7 +796,7 @@ Public Class WMXform
                     End If
                     p += 1
                 End While
-                ReDim Preserve WMXarray(p)
+                ReDim Preserve WMXarray(p - 1)
                 MySerialViewer.Refresh()
                 Manager.MyCommPipe.Write(New String(WMXarray))
                 Show_WMX_msg(WMXarray)
@@ -1214,7 +1214,7 @@ Public Class WMXform
                     MySerialViewer.Refresh()
 
 
-                    Manager.MyCommPipe.Write(New String(WMXarray))
+                    Manager.MyCommPipe.Write(New String(WMXarray, 0, p))
                     AutoSendStatus.Text = ("WMX to " & CurrentAutoID)
                 Else
                     AutoSendStatus.Text = "Off-Line. Cannot send."

@@ -99,6 +99,34 @@ Public Class DataModeToolsTests
     End Sub
 
     ''' <summary>
+    ''' Send and Auto Send write the frame up to and including its EOT, and no more; the Binary Test
+    ''' text (F2 in the data box), bytes from 0x80 up among them, goes out over TCP byte for byte and
+    ''' comes back from the radio's loopback as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub WmxSendAndAutoSendWriteTheFrameByteForByteUpToItsEot()
+        Using link = Online()
+            link.Form.WMXMenuItem.PerformClick()
+            Dim w As WMXform = Manager.myWMXform
+            Dim client As TelnetClient = link.Form.MyCommPipe.MyTelnetClient
+            Raise(w.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.F2))
+            Dim sent As String = w.TextBox1.Text
+            w.RxMessageView.Rows.Clear()
+            RadioHarness.Pump(Function() w.SendButton.Enabled)
+            w.SendButton.PerformClick()
+            Assert.True(RadioHarness.Pump(Function() w.RxMessageView.Rows(0).Cells("Data").Value IsNot Nothing))
+            Assert.Equal(sent, w.RxMessageView.Rows(0).Cells("Data").Value)
+            Assert.EndsWith(Chr(16) & Chr(3) & Chr(4), client.DataOut, StringComparison.Ordinal)
+            client.DataOut = Nothing
+            w.AutoInterval.Value = 100
+            w.StartAuto.PerformClick()
+            Assert.True(RadioHarness.Pump(Function() client.DataOut IsNot Nothing))
+            w.StartAuto.PerformClick()
+            Assert.EndsWith(Chr(16) & Chr(3) & Chr(4), client.DataOut, StringComparison.Ordinal)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A log as the Logger writes it: the frame is listed with the time of the stamp before it, and
     ''' each load saves the list to test.xlsx; the second load reopens that file.
     ''' </summary>
