@@ -122,7 +122,7 @@ Public Class FileTransmit
             Dim sent As Long = 0
 
             While (ShouldRun = True And reader.Peek <> -1)
-                line = reader.ReadLine & Environment.NewLine
+                line = reader.ReadLine & vbCrLf
 
                 If CharacterDelay = 0 Then
                     RaiseEvent SendString(line)

@@ -57,17 +57,19 @@ Public Class DataModeToolsTests
         End Using
     End Sub
 
+    ''' <summary>Each line goes out with CR LF, so the radio runs the commands in the file.</summary>
     <Fact>
     Public Sub FileDroppedOnTheTerminalIsSentToTheRadio()
         Dim path As String = IO.Path.GetTempFileName
-        IO.File.WriteAllText(path, "line one" & vbCrLf & "line two" & vbCrLf)
+        IO.File.WriteAllText(path, "line one" & vbCrLf & "line two" & vbCrLf & "+++" & vbCrLf & "ATSL" & vbCrLf & "EXIT" & vbCrLf)
         Using link = Online()
             Dim drop As New DataObject(DataFormats.FileDrop, New String() {path})
             Raise(link.Form.TerminalWindow, "OnDragDrop", New DragEventArgs(drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
             Dim sender As FileTransmit = Application.OpenForms.OfType(Of FileTransmit).Single
             sender.sendButton.PerformClick()
-            Assert.True(RadioHarness.Pump(Function() link.Form.TerminalWindow.Text.EndsWith("two" & vbCrLf)))
-            Assert.Equal("line one" & vbCrLf & "line two" & vbCrLf, link.Form.TerminalWindow.Text)
+            Assert.True(RadioHarness.Pump(Function() link.Log.ToArray().Contains("  > EXIT")))
+            Assert.Contains("  > ATSL", link.Log.ToArray())
+            Assert.StartsWith("line one" & vbCrLf & "line two" & vbCrLf & "RV-M7", link.Form.TerminalWindow.Text)
             sender.Close()
         End Using
         IO.File.Delete(path)
