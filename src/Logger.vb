@@ -11,10 +11,10 @@ Imports ShellControl
 ''' </summary>
 Public Class Logger
     Structure LogSettings
-        Friend FileName As String
-        Friend DirName As String
-        Friend TimeStamp As Boolean
-        Friend StampInterval As Integer
+        Public FileName As String
+        Public DirName As String
+        Public TimeStamp As Boolean
+        Public StampInterval As Integer
     End Structure
     Friend MySettingsFileName As String = "LoggerSettings.xml"
     Friend MyLogSettings As LogSettings

@@ -189,6 +189,31 @@ Public Class DataModeToolsTests
         End Using
     End Sub
 
+    ''' <summary>The log file and time-stamp options chosen and started with are there at the next start.</summary>
+    <Fact>
+    Public Sub LoggerKeepsTheChosenFileAndTimeStampsForTheNextStart()
+        Dim form As Manager = RadioManager.My.MyProject.Forms.Manager
+        form.Show()
+        form.LogFileManagerToolStripMenuItem.PerformClick()
+        Dim file As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\chosen.log"
+        Manager.MyLogger.TB_LogFileName.Text = file
+        Manager.MyLogger.CB_InsertTimestamp.Checked = True
+        Manager.MyLogger.UD_StampInterval.Value = 42
+        Manager.MyLogger.BUT_StartLog.PerformClick()
+        Manager.MyLogger.BUT_StartLog.PerformClick()
+        Manager.MyLogger.Dispose()
+        Manager.MyLogger = Nothing    ' as at the next start
+        form.LogFileManagerToolStripMenuItem.PerformClick()
+        Assert.Equal(file, Manager.MyLogger.TB_LogFileName.Text)
+        Assert.True(Manager.MyLogger.CB_InsertTimestamp.Checked)
+        Assert.Equal(42, Manager.MyLogger.UD_StampInterval.Value)
+        IO.File.Delete(Manager.MyLogger.MySettingsFileName)
+        IO.File.Delete(file)
+        Manager.MyLogger.Dispose()
+        Manager.MyLogger = Nothing
+        form.Close()
+    End Sub
+
     Private Received As New List(Of WMXform.WMSpacket)
     Private Sub Got(ByRef packet As WMXform.WMSpacket, ByRef data As String)
         Received.Add(packet)
