@@ -57,17 +57,19 @@ Public Class DataModeToolsTests
         End Using
     End Sub
 
+    ''' <summary>Each line goes out with CR LF, so the radio runs the commands in the file.</summary>
     <Fact>
     Public Sub FileDroppedOnTheTerminalIsSentToTheRadio()
         Dim path As String = IO.Path.GetTempFileName
-        IO.File.WriteAllText(path, "line one" & vbCrLf & "line two" & vbCrLf)
+        IO.File.WriteAllText(path, "line one" & vbCrLf & "line two" & vbCrLf & "+++" & vbCrLf & "ATSL" & vbCrLf & "EXIT" & vbCrLf)
         Using link = Online()
             Dim drop As New DataObject(DataFormats.FileDrop, New String() {path})
             Raise(link.Form.TerminalWindow, "OnDragDrop", New DragEventArgs(drop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
             Dim sender As FileTransmit = Application.OpenForms.OfType(Of FileTransmit).Single
             sender.sendButton.PerformClick()
-            Assert.True(RadioHarness.Pump(Function() link.Form.TerminalWindow.Text.EndsWith("two" & vbCrLf)))
-            Assert.Equal("line one" & vbCrLf & "line two" & vbCrLf, link.Form.TerminalWindow.Text)
+            Assert.True(RadioHarness.Pump(Function() link.Log.ToArray().Contains("  > EXIT")))
+            Assert.Contains("  > ATSL", link.Log.ToArray())
+            Assert.StartsWith("line one" & vbCrLf & "line two" & vbCrLf & "RV-M7", link.Form.TerminalWindow.Text)
             sender.Close()
         End Using
         IO.File.Delete(path)
@@ -95,6 +97,34 @@ Public Class DataModeToolsTests
             RadioHarness.Pump(Function() w.ErrCount.Text <> errors)
             w.Button3.PerformClick()
             Assert.Contains("Dest ID too long", Manager.MyTextViewer.RichTextBox1.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Send and Auto Send write the frame up to and including its EOT, and no more; the Binary Test
+    ''' text (F2 in the data box), bytes from 0x80 up among them, goes out over TCP byte for byte and
+    ''' comes back from the radio's loopback as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub WmxSendAndAutoSendWriteTheFrameByteForByteUpToItsEot()
+        Using link = Online()
+            link.Form.WMXMenuItem.PerformClick()
+            Dim w As WMXform = Manager.myWMXform
+            Dim client As TelnetClient = link.Form.MyCommPipe.MyTelnetClient
+            Raise(w.TextBox1, "OnKeyDown", New KeyEventArgs(Keys.F2))
+            Dim sent As String = w.TextBox1.Text
+            w.RxMessageView.Rows.Clear()
+            RadioHarness.Pump(Function() w.SendButton.Enabled)
+            w.SendButton.PerformClick()
+            Assert.True(RadioHarness.Pump(Function() w.RxMessageView.Rows(0).Cells("Data").Value IsNot Nothing))
+            Assert.Equal(sent, w.RxMessageView.Rows(0).Cells("Data").Value)
+            Assert.EndsWith(Chr(16) & Chr(3) & Chr(4), client.DataOut, StringComparison.Ordinal)
+            client.DataOut = Nothing
+            w.AutoInterval.Value = 100
+            w.StartAuto.PerformClick()
+            Assert.True(RadioHarness.Pump(Function() client.DataOut IsNot Nothing))
+            w.StartAuto.PerformClick()
+            Assert.EndsWith(Chr(16) & Chr(3) & Chr(4), client.DataOut, StringComparison.Ordinal)
         End Using
     End Sub
 
@@ -157,6 +187,31 @@ Public Class DataModeToolsTests
             logger.BUT_StartLog.PerformClick()
             Assert.Matches("^\r\n}}STARTLOGGING{{\r\n\r\n>>TIME .+<<\r\nRR\r$", IO.File.ReadAllText(file).Substring(before))
         End Using
+    End Sub
+
+    ''' <summary>The log file and time-stamp options chosen and started with are there at the next start.</summary>
+    <Fact>
+    Public Sub LoggerKeepsTheChosenFileAndTimeStampsForTheNextStart()
+        Dim form As Manager = RadioManager.My.MyProject.Forms.Manager
+        form.Show()
+        form.LogFileManagerToolStripMenuItem.PerformClick()
+        Dim file As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\chosen.log"
+        Manager.MyLogger.TB_LogFileName.Text = file
+        Manager.MyLogger.CB_InsertTimestamp.Checked = True
+        Manager.MyLogger.UD_StampInterval.Value = 42
+        Manager.MyLogger.BUT_StartLog.PerformClick()
+        Manager.MyLogger.BUT_StartLog.PerformClick()
+        Manager.MyLogger.Dispose()
+        Manager.MyLogger = Nothing    ' as at the next start
+        form.LogFileManagerToolStripMenuItem.PerformClick()
+        Assert.Equal(file, Manager.MyLogger.TB_LogFileName.Text)
+        Assert.True(Manager.MyLogger.CB_InsertTimestamp.Checked)
+        Assert.Equal(42, Manager.MyLogger.UD_StampInterval.Value)
+        IO.File.Delete(Manager.MyLogger.MySettingsFileName)
+        IO.File.Delete(file)
+        Manager.MyLogger.Dispose()
+        Manager.MyLogger = Nothing
+        form.Close()
     End Sub
 
     Private Received As New List(Of WMXform.WMSpacket)
