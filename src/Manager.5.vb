@@ -349,7 +349,10 @@ Partial Public Class Manager
             ' The model combo's selected index is passed as the radio to read. CurrentOperation is
             ' set to RADIO_READ only after the reads have been queued. The settings controls get
             ' their handles first: a bound control passes a read value on to the model only once
-            ' its handle exists, and most sit in groups or on tabs not shown yet.
+            ' its handle exists, and most sit in groups or on tabs not shown yet. The groups are
+            ' shown before: under Mono a group's window takes in a child's made before it (the
+            ' frequency tree's, made on a node expand) only when it is made as a shown window.
+            ShowSettingsGroupBoxs(True)
             CreateHandles(TC_Interaction)
             ReadAllSettings(ModelNumBox.SelectedIndex)
             ClearUpdateChecks()

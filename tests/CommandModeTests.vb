@@ -122,6 +122,8 @@ Public Class CommandModeTests
             Assert.Equal("VHF", f.BandBox.Text)
             Assert.Equal("154.6", f.FreqTree.Nodes(4).Nodes(0).Text)
             Assert.Equal("159.48", f.FreqTree.Nodes(4).Nodes(1).Text)
+            ' The tree is drawn: its window lies inside its group's, not parked outside it.
+            Assert.True(f.GB_FreqGroup.RectangleToScreen(f.GB_FreqGroup.ClientRectangle).Contains(f.FreqTree.RectangleToScreen(f.FreqTree.ClientRectangle)))
             Assert.Equal("12**", f.RepeaterGrid.Item(0, 0).Value)
             Assert.Equal("0042", f.RepeaterGrid.Item(1, 0).Value)
         End Using
