@@ -314,7 +314,7 @@ Partial Public Class Manager
     ''' <summary>
     ''' Top-level nodes (Level 0) cannot have their labels edited; any deeper node can.
     ''' </summary>
-    Private Sub FreqTree_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub FreqTree_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles FreqTree.AfterSelect
         Dim myindex As Integer = e.Node.Index
         Dim level As Integer = e.Node.Level
 

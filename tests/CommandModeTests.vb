@@ -136,9 +136,13 @@ Public Class CommandModeTests
             Dim f As Manager = link.Form
             f.MyIDBox.Text = "ABCD"
             f.Update2.Checked = True
-            f.FreqTree.Nodes(4).Nodes(0).Text = "155.125"
-            f.FreqTree.Nodes(4).Nodes(0).Checked = True
-            f.Update1.Checked = True
+            ' The RX frequency is edited as a user does: selecting it allows label editing.
+            Dim rx As TreeNode = f.FreqTree.Nodes(4).Nodes(0)
+            f.FreqTree.SelectedNode = rx
+            Assert.True(f.FreqTree.LabelEdit)
+            rx.BeginEdit()
+            f.FreqTree.Controls.OfType(Of TextBox).Single().Text = "155.125"
+            rx.EndEdit(False)
             f.RepeaterGrid.Item(0, 1).Value = "3456"
             f.RepeaterGrid.Item(1, 1).Value = "78**"
             Assert.True(f.Update9.Checked)
