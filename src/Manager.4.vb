@@ -246,6 +246,8 @@ Partial Public Class Manager
                     If intvalue <= ComParity.Items.Count Then
                         ComParity.SelectedIndex = intvalue
                     End If
+                    ' The model takes the reply too: a combo already showing it raises no change.
+                    CurrentRadio.ComPorts(0).Parity.ChangeValue(ParmS)
                 End If
             Case "ATF"  ' download HOPING frequency
                 If lenparm > 0 Then
@@ -329,6 +331,8 @@ Partial Public Class Manager
                 If intvalue <= IOModeCombo.Items.Count - 1 And lenparm > 0 Then
                     IOModeCombo.SelectedIndex = intvalue
                 End If
+                ' The model takes the reply too: a combo already showing it raises no change.
+                CurrentRadio.ComPorts(0).IOmode.ChangeValue(ParmS)
 
             Case "ATXR"  ' set the repeater mode on or off
                 If lenparm > 0 Then

@@ -265,6 +265,9 @@ Public Class CommandModeTests
             ' What SaveSetup does once its dialog has the file name.
             link.Form.UpdateRadioValues(CurrentRadio)
             SaveRadioData(path, CurrentRadio)
+            ' The radio answered 0 for its IO mode and parity.
+            Assert.Matches("ATIO</Command>\s*<Value>0<", IO.File.ReadAllText(path))
+            Assert.Matches("ATNB</Command>\s*<Value>0<", IO.File.ReadAllText(path))
         End Using
         Using link As New RadioHarness()
             Assert.NotEqual("BEEF", link.Form.MyIDBox.Text)
