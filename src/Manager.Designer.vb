@@ -1272,7 +1272,6 @@ Partial Class Manager
         '
         'TP_PLtab
         '
-        Me.TP_PLtab.Controls.Add(Me.GB_PLGroupBox)
         Me.TP_PLtab.Location = New System.Drawing.Point(4, 22)
         Me.TP_PLtab.Name = "TP_PLtab"
         Me.TP_PLtab.Padding = New System.Windows.Forms.Padding(3)
@@ -1284,6 +1283,7 @@ Partial Class Manager
         'SecurityTab
         '
         Me.SecurityTab.Controls.Add(Me.GB_EncryptionGroup)
+        Me.SecurityTab.Controls.Add(Me.GB_PLGroupBox)
         Me.SecurityTab.Location = New System.Drawing.Point(4, 22)
         Me.SecurityTab.Name = "SecurityTab"
         Me.SecurityTab.Padding = New System.Windows.Forms.Padding(3)
@@ -2505,7 +2505,7 @@ Partial Class Manager
         Me.GB_PLGroupBox.Controls.Add(Me.ManDownGroup)
         Me.GB_PLGroupBox.Controls.Add(Me.OFFbutton)
         Me.GB_PLGroupBox.Controls.Add(Me.UpdatePL1)
-        Me.GB_PLGroupBox.Location = New System.Drawing.Point(6, 6)
+        Me.GB_PLGroupBox.Location = New System.Drawing.Point(412, 6)
         Me.GB_PLGroupBox.Name = "GB_PLGroupBox"
         Me.GB_PLGroupBox.Size = New System.Drawing.Size(300, 200)
         Me.GB_PLGroupBox.TabIndex = 0

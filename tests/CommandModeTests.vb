@@ -249,9 +249,13 @@ Public Class CommandModeTests
             Assert.True(RadioHarness.Pump(Function() Took(link, "ATCT 60000")))
             f.Button7.PerformClick()
             Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE AndAlso Took(link, "ATSV")))
-            Assert.True(link.Discover())
-            ' OFF sits on the personal-locator tab, which this model hides: its click is raised directly.
-            f.OFFbutton.GetType.GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.OFFbutton, {EventArgs.Empty})
+        End Using
+        ' OFF sits in the personal-locator group, on the Security tab of the models that have one.
+        Using link As New RadioHarness("--model", "RV-M7-PL")
+            Read(link)
+            link.Form.TC_Interaction.SelectedTab = link.Form.SecurityTab
+            Assert.True(link.Form.OFFbutton.Visible)
+            link.Form.OFFbutton.PerformClick()
             Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE AndAlso Took(link, "OFF")))
         End Using
     End Sub
