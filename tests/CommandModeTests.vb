@@ -122,6 +122,8 @@ Public Class CommandModeTests
             Assert.Equal("VHF", f.BandBox.Text)
             Assert.Equal("154.6", f.FreqTree.Nodes(4).Nodes(0).Text)
             Assert.Equal("159.48", f.FreqTree.Nodes(4).Nodes(1).Text)
+            ' The tree is drawn: its window lies inside its group's, not parked outside it.
+            Assert.True(f.GB_FreqGroup.RectangleToScreen(f.GB_FreqGroup.ClientRectangle).Contains(f.FreqTree.RectangleToScreen(f.FreqTree.ClientRectangle)))
             Assert.Equal("12**", f.RepeaterGrid.Item(0, 0).Value)
             Assert.Equal("0042", f.RepeaterGrid.Item(1, 0).Value)
         End Using
@@ -134,9 +136,13 @@ Public Class CommandModeTests
             Dim f As Manager = link.Form
             f.MyIDBox.Text = "ABCD"
             f.Update2.Checked = True
-            f.FreqTree.Nodes(4).Nodes(0).Text = "155.125"
-            f.FreqTree.Nodes(4).Nodes(0).Checked = True
-            f.Update1.Checked = True
+            ' The RX frequency is edited as a user does: selecting it allows label editing.
+            Dim rx As TreeNode = f.FreqTree.Nodes(4).Nodes(0)
+            f.FreqTree.SelectedNode = rx
+            Assert.True(f.FreqTree.LabelEdit)
+            rx.BeginEdit()
+            f.FreqTree.Controls.OfType(Of TextBox).Single().Text = "155.125"
+            rx.EndEdit(False)
             f.RepeaterGrid.Item(0, 1).Value = "3456"
             f.RepeaterGrid.Item(1, 1).Value = "78**"
             Assert.True(f.Update9.Checked)
@@ -243,9 +249,13 @@ Public Class CommandModeTests
             Assert.True(RadioHarness.Pump(Function() Took(link, "ATCT 60000")))
             f.Button7.PerformClick()
             Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE AndAlso Took(link, "ATSV")))
-            Assert.True(link.Discover())
-            ' OFF sits on the personal-locator tab, which this model hides: its click is raised directly.
-            f.OFFbutton.GetType.GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.OFFbutton, {EventArgs.Empty})
+        End Using
+        ' OFF sits in the personal-locator group, on the Security tab of the models that have one.
+        Using link As New RadioHarness("--model", "RV-M7-PL")
+            Read(link)
+            link.Form.TC_Interaction.SelectedTab = link.Form.SecurityTab
+            Assert.True(link.Form.OFFbutton.Visible)
+            link.Form.OFFbutton.PerformClick()
             Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE AndAlso Took(link, "OFF")))
         End Using
     End Sub
@@ -259,6 +269,9 @@ Public Class CommandModeTests
             ' What SaveSetup does once its dialog has the file name.
             link.Form.UpdateRadioValues(CurrentRadio)
             SaveRadioData(path, CurrentRadio)
+            ' The radio answered 0 for its IO mode and parity.
+            Assert.Matches("ATIO</Command>\s*<Value>0<", IO.File.ReadAllText(path))
+            Assert.Matches("ATNB</Command>\s*<Value>0<", IO.File.ReadAllText(path))
         End Using
         Using link As New RadioHarness()
             Assert.NotEqual("BEEF", link.Form.MyIDBox.Text)
