@@ -132,17 +132,23 @@ Public Class CommunicationPipe
                     If Not Me.ConnectTelnetSocket() Then
                         StatusText = "Error. Cannot connect to server "
                     Else
+                        OK = True
                         StatusText = "Connected to server." & Me.HostIP & ":" & HostPort
                     End If
                 Case CommunicationMethod.TCPserver
-                    ' In server mode the status always reads as listening. StartTheServer's result
-                    ' is not checked.
-                    StartTheServer()
-                    StatusText = "Server listening on" & HostIP & ":" & HostPort
+                    ' In server mode the status reads as listening only when StartTheServer
+                    ' succeeds.
+                    If StartTheServer() Then
+                        OK = True
+                        StatusText = "Server listening on" & HostIP & ":" & HostPort
+                    Else
+                        StatusText = "Error. Cannot start server on " & HostIP & ":" & HostPort
+                    End If
 
             End Select
         Catch ex As Exception
         End Try
+        Return OK
     End Function
 
     '''  <summary>
@@ -252,8 +258,7 @@ Public Class CommunicationPipe
     Function Write(ByRef s As String) As Boolean
         Try
             ' Serial writes return WriteRS232string's result, so an empty string or a closed port
-            ' gives False. TCP writes always return True, and so does an exception, because the
-            ' catch falls through to the final Return True.
+            ' gives False. TCP writes return True, while an exception gives False from the catch.
             Select Case MyCommMethod
                 Case CommunicationMethod.COMport
                     Return WriteRS232string(s)
@@ -265,6 +270,7 @@ Public Class CommunicationPipe
                     Return True
             End Select
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -272,8 +278,8 @@ Public Class CommunicationPipe
     ''' Write  a character to the current output device 
     ''' but do NOT wait for buffer space.
     Function Write(ByRef c As Char) As Boolean
-        ' Convert.ToByte throws for a character code above 255. The catch then falls to Return
-        ' True, so nothing is sent on any link. The serial branch writes the character as a string
+        ' Convert.ToByte throws for a character code above 255. The catch then returns False,
+        ' so nothing is sent on any link. The serial branch writes the character as a string
         ' through the port's code page 1252 encoding, while the TCP branches send the raw byte.
         Try
             Dim ba(0) As Byte
@@ -295,6 +301,7 @@ Public Class CommunicationPipe
                     Return True
             End Select
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -431,10 +438,15 @@ Public Class CommunicationPipe
     ''' Start the degenerate server for this user
     '''  </summary>
     Function StartTheServer() As Boolean
-        ' The server object is created only once with ServerAddrHint and HostPortNumber. Later
-        ' calls update only DesiredServerIP before listening again, so a changed port number does
-        ' not reach an existing server.
+        ' The server object is created with ServerAddrHint and HostPortNumber, and is replaced
+        ' when the port number changes. Otherwise later calls update only DesiredServerIP before
+        ' listening again.
         Try
+            If MyTelnetServer IsNot Nothing AndAlso MyTelnetServer.MyServerPort <> HostPortNumber Then
+                MyTelnetServer.Close()
+                MyTelnetServer.OKtoRun = False
+                MyTelnetServer = Nothing
+            End If
             If MyTelnetServer Is Nothing Then
                 MyTelnetServer = New TelnetServer(ServerAddrHint, HostPortNumber)
             Else
@@ -543,7 +555,9 @@ Public Class CommunicationPipe
             SerPort.Encoding = System.Text.Encoding.GetEncoding(1252)
 
             ' SetDTR and SetRTS work on the RS232Port field and only act when that port is already
-            ' open.
+            ' open. The new port gets DTR and RTS directly, and raises them when it opens.
+            SerPort.DtrEnable = True
+            SerPort.RtsEnable = True
             SetDTR(True)
             SetRTS(True)
             ' If Open throws, for example because the port is in use or missing, the outer catch
