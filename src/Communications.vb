@@ -97,7 +97,7 @@ Public Module Communications
 
                     dbug &= valC
                     If dbug.Length > 500 Then
-                        dbug = Left(dbug, 400)
+                        dbug = Right(dbug, 400)
                     End If
                     ' These calls sit inside the inner Try. An exception from any consumer skips
                     ' the rest of them for that byte, but the line building below still runs.
