@@ -30,13 +30,15 @@ Module CryptoSubs
         Dim cryptedbytes() As Byte = ct.TransformFinalBlock(RawData, 0, RawData.Length)
 
         Dim outbuffer(15) As Byte
-        ct.TransformBlock(RawData, 0, RawData.Length, outbuffer, 0)
+        ct.TransformBlock(RawData, 0, outbuffer.Length, outbuffer, 0)
 
         crypted = ""
         For x = 0 To outbuffer.Length - 1
             bdata(x) = Chr(cryptedbytes(x))
             crypted += Right("00" & Hex(cryptedbytes(x)), 2)
         Next
+        ct.Dispose()
+        aes.Dispose()
         Return crypted
     End Function
 End Module
