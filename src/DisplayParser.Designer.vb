@@ -102,6 +102,7 @@ Partial Class DisplayParser
         Me.Controls.Add(Me.MessageCount)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.PauseButton)
+        Me.KeyPreview = True
         Me.Name = "DisplayParser"
         Me.Text = "Form1"
         Me.ResumeLayout(False)

@@ -11,7 +11,7 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class DisplayParser
     ''' <summary>
-    ''' Toggled by the Pause button and the P key in the text box; while True, AddText discards
+    ''' Toggled by the Pause button, F12 and the P key in the text box; while True, AddText discards
     ''' bytes before counting or parsing them.
     ''' </summary>
     Public paused As Boolean = False
@@ -36,7 +36,8 @@ Public Class DisplayParser
     End Enum
     ''' <summary>
     ''' Shared between calls of ParseAUXrf, which moves it forward one step per stored byte and
-    ''' returns it to LOOK_START after a packet is displayed.
+    ''' returns it to LOOK_START after a packet is displayed, or to LOOK_FUNC when the byte that
+    ''' triggered the display is SOH.
     ''' </summary>
     Public ParseState As AUX_P_STATES = AUX_P_STATES.LOOK_START
     Public ParserProtocol As Protocols
@@ -65,15 +66,19 @@ Public Class DisplayParser
         Try
             ' Cancelling the close keeps this instance, with its static parser buffers and
             ' settings, alive for the next Show.
-            e.Cancel = True ''  Dont allow it to be destroyed
-            Me.Hide()
+            If e.CloseReason <> System.Windows.Forms.CloseReason.ApplicationExitCall AndAlso e.CloseReason <> System.Windows.Forms.CloseReason.WindowsShutDown Then
+                e.Cancel = True ''  Dont allow it to be destroyed
+                Me.Hide()
+            End If
         Catch ex As Exception
 
         End Try
 
     End Sub
     Private Sub DisplayParser_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-
+        If e.KeyCode = System.Windows.Forms.Keys.F12 Then
+            PauseButton_Click(sender, e)
+        End If
     End Sub
 
     Private Sub DisplayParser_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
@@ -160,6 +165,8 @@ Public Class DisplayParser
             If MessLen >= 500 Then
                 MessLen = 0
                 Message(0) = 0
+                PacketStartDetect = False
+                Me.ParseState = AUX_P_STATES.LOOK_START
                 Exit Sub
             End If
 
@@ -221,6 +228,11 @@ Public Class DisplayParser
                     Me.ParseState = AUX_P_STATES.LOOK_START
                     MessLen = 0
                     Message(0) = 0
+                    If N = Asc(vbSOH) Then
+                        Message(0) = Asc(vbSOH)
+                        MessLen = 1
+                        Me.ParseState = AUX_P_STATES.LOOK_FUNC
+                    End If
                     Me.MessageCount.Text = PacketCount.ToString
             End Select
             If Me.ParseState = DisplayParser.AUX_P_STATES.FOUND_EOT Then
