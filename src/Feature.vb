@@ -196,7 +196,7 @@ Public Class Feature
                 ' InStr returns the 1-based position of Value or 0, and any nonzero position
                 ' converts to True. If the call throws, the Catch falls through and the getter
                 ' returns False.
-                If InStr("1TtYyOo", Value) Then
+                If Len(Value) > 0 AndAlso InStr("1TtYyOo", Value) Then
                     Return True
                 Else
                     Return False
@@ -224,7 +224,7 @@ Public Class Feature
             Try
                 ' Uses the same substring test as BinaryOneProperty with the results swapped. A
                 ' caught exception still ends with the default False.
-                If InStr("1TtYyOo", Value) Then
+                If Len(Value) > 0 AndAlso InStr("1TtYyOo", Value) Then
                     Return False
                 Else
                     Return True
