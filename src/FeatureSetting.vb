@@ -209,7 +209,7 @@ Public Class FeatureSetting
                 End If
                 'Computes the new setting value from whatever is checked
                 newval = 0
-                For index = 0 To checkbox1.Items.Count
+                For index = 0 To checkbox1.Items.Count - 1
                     setobj = checkbox1.Items(index)             'cast to a setting
                     i = setobj.IntegerValue                     'Gets an integer value
                 Next
@@ -281,7 +281,7 @@ Public Class Setting
         Set(ByVal value As String)
             'Probably ought to throw an exception, which needs to be handled
             If value IsNot Nothing Then
-                Me.Value = value
+                Me.Description = value
             End If
 
         End Set
@@ -295,7 +295,7 @@ Public Class Setting
         Set(ByVal value As String)
             'Probably ought to throw an exception, which needs to be handled
             If value IsNot Nothing Then
-                Me.Value = value
+                Me.Description = value
             End If
 
         End Set
