@@ -101,8 +101,9 @@ Public Class FileTransmit
     End Sub
 
     Private Sub SendFile()
+        Dim reader As IO.StreamReader = Nothing
         Try
-            Dim reader As IO.StreamReader = New IO.StreamReader(File)
+            reader = New IO.StreamReader(File)
             Dim line As String = ""
             Dim buffer() As Char = New Char(1 << 13) {}
 
@@ -149,8 +150,11 @@ Public Class FileTransmit
             End While
 
             reader.Close()
+        Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is UnauthorizedAccessException
+            MessageBox.Show(ex.Message)
         Catch
         Finally
+            If reader IsNot Nothing Then reader.Dispose()
             UIShowSend()
         End Try
 
