@@ -42,6 +42,7 @@ Public Module INIsubs
             ' Closes file number 2 on failure too, so a later LoadConfig or SaveConfig can reopen
             ' it.
             FileClose(2)
+            MsgBox("Unable to save configuration file: " & ConfigFile & vbCr & ex.Message)
         End Try
     End Sub
 
@@ -122,6 +123,7 @@ Public Module INIsubs
             Loop
             FileClose(2)
         Catch ex As Exception
+            FileClose(2)
             Dim result = CInt(MsgBox("Critical Error!  Manager.ini file is corrupt or missing. Line:" & Str(Ct) & " " & Record & vbCr & "Recreate it?", MsgBoxStyle.YesNo))
             ' Yes rewrites the file from the settings loaded so far; No ends the whole
             ' application.
@@ -189,11 +191,11 @@ Public Module INIsubs
         Dim D As String = ""
 
         s = Trim(s)
-        ' The delimiter is the last found in the order "=", ",", ":", so colon wins over comma,
+        ' The delimiter is the last found in the order "=", ":", ",", so comma wins over colon,
         ' and space is used when none appear.
         If InStr(s, "=") > 0 Then D = "="
-        If InStr(s, ",") > 0 Then D = ","
         If InStr(s, ":") > 0 Then D = ":"
+        If InStr(s, ",") > 0 Then D = ","
         If D = "" Then D = " "
 
         WordCt = CountCSWords(s)
@@ -243,13 +245,14 @@ L0:
 #End Region
 
     ''' <summary>
-    ''' Serializes rd using its runtime type; a failed save is silently ignored.
+    ''' Serializes rd using its runtime type; a failed save shows a message.
     ''' </summary>
     Public Sub SaveRadioData(ByVal Fname As String, ByRef rd As TornetoModel)
         Dim S As New XMLsaver
         Try
             S.SaveToXML(Fname, rd, rd.GetType)
         Catch ex As Exception
+            MsgBox("Unable to save radio data: " & Fname & vbCr & ex.Message)
         End Try
         S = Nothing
     End Sub
