@@ -62,6 +62,12 @@ Public Class Logger
         ' again.
         e.Cancel = True
         BinaryLogging = False
+        Timer1.Enabled = False
+        If objStreamWriter IsNot Nothing Then
+            objStreamWriter.Close()
+            objStreamWriter = Nothing
+        End If
+        UpdateForm()
         Hide()
 
     End Sub
@@ -90,8 +96,8 @@ Public Class Logger
         ' byte; bytes at 10:00:00 and 10:00:03 get a stamp before the second one.
         If CB_StampAll.Checked And Now.Subtract(lasttime).TotalSeconds > 2 Then
             TimeStampInLog()
-            lasttime = Now
         End If
+        lasttime = Now
         If Not BinaryLogging Then Exit Sub
         Dim c As Char
         LBL_BytesLogged.Text = BytesLogged.ToString
@@ -127,6 +133,11 @@ Public Class Logger
         Dim FNAME As String = TB_LogFileName.Text.Trim
         If BinaryLogging Then
             OpenLogStream(FNAME)
+            If objStreamWriter Is Nothing Then
+                BinaryLogging = False
+                UpdateForm()
+                Exit Sub
+            End If
             Timer1.Enabled = True
             If CB_InsertTimestamp.Checked Then
                 objStreamWriter.Write(vbCrLf & "}}STARTLOGGING{{" & vbCrLf)
@@ -146,7 +157,7 @@ Public Class Logger
     End Sub
     Public Sub OpenLogStream(ByVal Fname As String)
         Try
-            If Not FileExists(MyLogSettings.DirName) Then Directory.CreateDirectory(MyLogSettings.DirName)
+            If Path.GetDirectoryName(Fname) <> "" AndAlso Not Directory.Exists(Path.GetDirectoryName(Fname)) Then Directory.CreateDirectory(Path.GetDirectoryName(Fname))
             If objStreamWriter Is Nothing Then
                 ' Append mode adds to an existing file instead of replacing it.
                 objStreamWriter = New StreamWriter(Fname, True)
@@ -187,7 +198,7 @@ Public Class Logger
         ofd.Filter = "All Files (*.*)|*.*"
         ofd.ValidateNames = False
         ofd.CheckFileExists = False
-        ofd.ShowDialog()
+        If ofd.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' CheckFileExists was set False above, so the Else branch always runs and stores the bare
         ' name and its folder.
         If ofd.CheckFileExists And ofd.CheckPathExists Then
