@@ -310,7 +310,7 @@ Partial Public Class Manager
                                 ComState = csSTATE.WAIT4PASSWORDPROMPT
                             End If
                         End If
-                        ComTimer = 0
+                        If ComState = csSTATE.WAIT4PASSWORDPROMPT OrElse New_Commamd.Response <> RadioResponses.GotOK Then ComTimer = 0
                     Catch ex As Exception
 
                     End Try
@@ -506,7 +506,8 @@ Partial Public Class Manager
                 End If
             Case csSTATE.GET_RADIO_INFO
                 ' Waits until ComTimer exceeds 1.5 or the pending slow write has finished, and
-                ' only while CurrentRadio is set. The serial number and firmware commands are
+                ' only while CurrentRadio is set; without it, the entry fails once ComTimer exceeds
+                ' 1.5. The serial number and firmware commands are
                 ' queued rather than written, so READY4COMMAND sends them one at a time with
                 ' normal response handling.
                 If (ComTimer > 1.5 Or MyCommPipe.DoneWithSlowWrite) And Not CurrentRadio Is Nothing Then
@@ -520,12 +521,13 @@ Partial Public Class Manager
                     ComTimer = 0
                     StatusTextTop.Text = "Radio is On-Line."
                     DiscoverButton.Text = "Disconnect"
+                ElseIf CurrentRadio Is Nothing And ComTimer > 1.5 Then
+                    ComState = csSTATE.FAILED_ENTERING
                 End If
             Case csSTATE.FAILED_ENTERING
-                ' Each failure closes the pipe and counts one attempt. A retry needs fewer than 3
+                ' Each failure counts one attempt; the pipe is closed when no retry follows. A retry needs fewer than 3
                 ' counted attempts and a visible DiscoverButton: failures one and two retry, and
                 ' the third shows "Could not find a radio." and returns to IDLE.
-                MyCommPipe.Close()
                 CommandModeTries = CommandModeTries + 1
                 'This is done to try new baudrates when searching out the radio.
                 If CommandModeTries < 3 And DiscoverButton.Visible = True Then
@@ -562,7 +564,7 @@ Partial Public Class Manager
                         End Select
                         BaudTries += 1
                         CommandModeTries = 0
-                        COMbits.Value = 8
+                        If BaudTries <> 6 Then COMbits.Value = 8
                         MyCommPipe.Close()
                         MyCommPipe.ConnectPipe()
                     End If
@@ -570,6 +572,7 @@ Partial Public Class Manager
                     '***********************************
                     ' Report could not connect
                     '***********************************
+                    MyCommPipe.Close()
                     Cursor = Cursors.Default
                     StatusTextTop.Text = "Could not find a radio."
                     ComState = csSTATE.IDLE
