@@ -152,7 +152,6 @@ Partial Public Class Manager
                         SendTree.ContextMenuStrip.Visible = True
                         SendTree.ContextMenuStrip.Enabled = True
                         SendTree.ContextMenuStrip.Show()
-                        SendTree.ContextMenuStrip.Items.Add("123")
                     End If
                 End If
             End If
@@ -330,8 +329,8 @@ Partial Public Class Manager
     End Sub
 
     ''' <summary>
-    ''' Saves CurrentRadio through SaveSetup; any error is swallowed, so a failed save shows no
-    ''' message.
+    ''' Saves CurrentRadio through SaveSetup, where SaveRadioData reports a failed write; any other
+    ''' error is swallowed.
     ''' </summary>
     Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click  'Save Radio Config
         Try
