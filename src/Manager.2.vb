@@ -455,6 +455,7 @@ Partial Public Class Manager
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscoverButton.Click
         Dim myreply As DialogResult
+        Dim clickDone As Boolean = False
         Try
             ' While a firmware upload is running, the click returns at once and changes nothing.
             If MyFirmwareUpdate.Visible Then
@@ -495,13 +496,14 @@ Partial Public Class Manager
                 MyAppSettings.AdvView = viewMODES.UnreadRadio
                 LBL_FileName.Visible = False
             End If
+            clickDone = True
 
         Catch ex As Exception
 
         End Try
-        ' Runs after both branches, and also after a swallowed error: whenever the link is
-        ' connected, EXIT is queued and the operation becomes qRadiotoTextMode.
-        If MyCommPipe.Connected Then
+        ' Runs only after a swallowed error: when the link is connected, EXIT is queued and
+        ' the operation becomes qRadiotoTextMode.
+        If Not clickDone AndAlso MyCommPipe.Connected Then
             PutInCommandQueue("EXIT", "")       ' to radiocommand state
             ConnectedInCommandMode = False
             CurrentOperation = COperation.qRadiotoTextMode
