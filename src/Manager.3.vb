@@ -97,7 +97,9 @@ Partial Public Class Manager
                 LBL_TechSeries.Visible = False
                 TXBX_TechSeries.Visible = False
                 TXBX_TechSeries.Text = ""
-                ModelNumBox.SelectedIndex = ModelNumBox.FindStringExact(strMODEL)
+                If CurrentRadio IsNot Nothing Then
+                    ModelNumBox.SelectedIndex = ModelNumBox.FindStringExact(strMODEL)
+                End If
 
         End Select
         ' A reply is held back only when a parameter was sent and no RPR has been received;
