@@ -126,8 +126,8 @@ Partial Public Class Manager
                     ' to text normalises it, so "450.000" is stored as "450". A word that is not a
                     ' number makes Convert.ToSingle throw out of this method.
                     BandBox.Text = GetWordInString(ParmS, 1)
-                    CurrentRadio.LowerBandFreq.Value = Convert.ToSingle(GetWordInString(ParmS, 2)).ToString
-                    CurrentRadio.UpperBandFreq.Value = Convert.ToSingle(GetWordInString(ParmS, 3)).ToString
+                    CurrentRadio.LowerBandFreq.Value = Convert.ToSingle(GetWordInString(ParmS, 2), System.Globalization.CultureInfo.InvariantCulture).ToString
+                    CurrentRadio.UpperBandFreq.Value = Convert.ToSingle(GetWordInString(ParmS, 3), System.Globalization.CultureInfo.InvariantCulture).ToString
                     FreqRangeText.Text = "Band: " & CurrentRadio.LowerBandFreq.Value & "MHz - " & CurrentRadio.UpperBandFreq.Value & "MHz"
                     FreqRangeText.ForeColor = Color.Black
                     BandFreqLabel.Enabled = True
@@ -212,10 +212,10 @@ Partial Public Class Manager
                 If intvalue <= OB_OTABaudList.Items.Count And lenparm > 0 Then
                     If CurrentRadio.OTAbaud IsNot Nothing Then
                         CurrentRadio.OTAbaud.ChangeValue(intvalue)
+                        ' The combo is positioned by the description text of the over-the-air baud
+                        ' setting, not by index.
+                        PositionCombo(OB_OTABaudList, CurrentRadio.OTAbaud.Descr)
                     End If
-                    ' The combo is positioned by the description text of the over-the-air baud
-                    ' setting, not by index.
-                    PositionCombo(OB_OTABaudList, CurrentRadio.OTAbaud.Descr)
                 Else
 
                 End If
@@ -243,7 +243,7 @@ Partial Public Class Manager
                 End If
             Case "ATNB"
                 If lenparm > 0 Then
-                    If intvalue <= ComParity.Items.Count Then
+                    If intvalue < ComParity.Items.Count Then
                         ComParity.SelectedIndex = intvalue
                     End If
                     ' The model takes the reply too: a combo already showing it raises no change.
@@ -365,7 +365,7 @@ Partial Public Class Manager
                     End If
                 End If
             Case "NMEAOUT"
-                If lenparm > 0 Then
+                If lenparm > 0 And (CurrentRadio.GPSfeatures IsNot Nothing) Then
                     CurrentRadio.GPSfeatures.NMEAout.SetBinaryOneValue(bValue)
                 End If
 
@@ -384,8 +384,10 @@ Partial Public Class Manager
             Case "GPS"
                 ' This runs even on an empty reply, which selects mode 0. The combo is then
                 ' positioned by that mode's description.
-                CurrentRadio.GPSfeatures.GPSmodes.ChangeValue(intvalue)
-                PositionCombo(GPSmode, CurrentRadio.GPSfeatures.GPSmodes.Descr)
+                If CurrentRadio.GPSfeatures IsNot Nothing Then
+                    CurrentRadio.GPSfeatures.GPSmodes.ChangeValue(intvalue)
+                    PositionCombo(GPSmode, CurrentRadio.GPSfeatures.GPSmodes.Descr)
+                End If
             Case "MANDOWN"
                 If lenparm > 0 Then
 
@@ -478,7 +480,7 @@ Partial Public Class Manager
                     ShowTrigBitInfo(CurrentRadio)
                 End If
             Case "TRIGEX"
-                If lenparm > 0 Then
+                If lenparm > 0 And (CurrentRadio.GPSfeatures IsNot Nothing) Then
                     ' Unlike TRIGBITS, only flagged bits change here and in TRIGPOL, so these
                     ' replies overlay an earlier TRIGBITS. After TRIGBITS 5, TRIGPOL 4 leaves bit
                     ' 0 ACTIVEHIGH and makes bit 2 ACTIVELOW.
@@ -501,7 +503,7 @@ Partial Public Class Manager
                 End If
 
             Case "TRIGPOL"
-                If lenparm > 0 Then
+                If lenparm > 0 And (CurrentRadio.GPSfeatures IsNot Nothing) Then
                     Dim bitcount As Int32 = CurrentRadio.GPSfeatures.TrigBits.Count - 1
                     For Indx = 0 To bitcount
                         If Pow(2, Indx) And intvalue Then
