@@ -15,7 +15,7 @@ Partial Public Class Manager
             For x = 0 To rad.GPSfeatures.TrigBits.Count - 1
                 ' Bits with no matching list box are skipped. Any exception ends the loop early
                 ' and is swallowed, so the bits already shown stay as they are.
-                If x <= TrigCLBs.Count Then
+                If x < TrigCLBs.Count Then
 
                     Select Case rad.GPSfeatures.GetTrigbit(x)
 
@@ -275,8 +275,9 @@ Partial Public Class Manager
 
     ''' <summary>
     ''' KeyDown filters by key code, which is converted to a Char. Letter keys give uppercase codes,
-    ''' so A-F and the digits row pass. Any other key is suppressed before KeyPress runs, and any
-    ''' accepted key marks the radio-settings group for update.
+    ''' so A-F and the digits row pass, as do Backspace, Delete and the arrow keys. Any other key is
+    ''' suppressed before KeyPress runs, and an accepted hex key marks the radio-settings group for
+    ''' update.
     ''' </summary>
     Private Sub MyIDBox_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyIDBox.KeyDown, TB_ListenAddr.KeyDown
 
@@ -284,7 +285,9 @@ Partial Public Class Manager
 
             Dim x As Char = Convert.ToChar(e.KeyCode)
 
-            If "abcdefABCDEF0123456789".Contains(x) = False Then
+            If e.KeyCode = Keys.Back Or e.KeyCode = Keys.Delete Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
+                e.SuppressKeyPress = False
+            ElseIf "abcdefABCDEF0123456789".Contains(x) = False Then
                 e.SuppressKeyPress = True
             Else
                 e.SuppressKeyPress = False
@@ -451,7 +454,7 @@ Partial Public Class Manager
         Catch ex As Exception
             ' On any failure the form falls back to the first model in MyRadios.
             CurrentRadio = MyRadios(0)
-            ModelNumBox.SelectedItem = 0
+            PositionCombo(ModelNumBox, CurrentRadio.ModelNumber.Value)
 
         End Try
 
