@@ -926,7 +926,7 @@ Partial Public Class Manager
             ' the command queue, so they do not wait behind queued commands.
             MyCommPipe.Write("" & vbCr)
             MyCommPipe.Write("" & vbCr)
-            RadioIsTransmitting = True
+            RadioIsTransmitting = False
             ' The unkey button takes back the colour of the square-wave button, its normal colour.
             UnkeyButton.BackColor = TXsquarebutton.BackColor
         End If
