@@ -16,10 +16,10 @@ Partial Public Class Manager
 
 
         Dim ChannelIndex As Integer = CInt(TestChannel.Value)
-        ' Returns early when the channel is below 1 or not below the node count, and the labels
-        ' keep their previous text. For example, with 4 nodes, channel 4 returns here, so only
-        ' channels 1 to 3 refresh the labels.
-        If ChannelIndex < 1 Or ChannelIndex >= FreqTree.Nodes.Count Then Exit Sub
+        ' Returns early when the channel is below 1 or above the node count, and the labels
+        ' keep their previous text. For example, with 4 nodes, channel 5 returns here, so only
+        ' channels 1 to 4 refresh the labels.
+        If ChannelIndex < 1 Or ChannelIndex > FreqTree.Nodes.Count Then Exit Sub
         If FreqTree.Nodes.Count >= ChannelIndex Then
             ' Each label is a 4-character prefix (the two letters plus two spaces) followed by the
             ' node text. TestChannel_ValueChanged depends on this prefix width when it cuts the
@@ -222,7 +222,7 @@ Partial Public Class Manager
         TerminalWindow.Text = ""
 
         If LowBalance.Enabled And LowBalance.Focused And MyCommPipe.Connected() And ConnectedInCommandMode And ComState = csSTATE.READY4COMMAND Then
-            PutInCommandQueue("ATRl", LowBalance.Value)
+            PutInCommandQueue("ATRL", LowBalance.Value)
             ChangesSaved = False
         End If
     End Sub
@@ -567,7 +567,7 @@ Partial Public Class Manager
                 MyCommPipe.COMbaud = StringToInt(COMBaudBox.Text)
                 MyCommPipe.COMstop = CInt(StopUD.Value)
                 MyCommPipe.COMport = ComPortList.SelectedItem
-                MyCommPipe.COMparity = ParityCombo.SelectedText
+                MyCommPipe.COMparity = ParityCombo.Text
                 If wasConnected Then
                     ConnectComms(True)
 
@@ -631,6 +631,7 @@ Partial Public Class Manager
         AddHandler COMBaudBox.SelectedIndexChanged, AddressOf COMBaudBox_SelectedIndexChanged
 
 
+        Dim Parity As String = MyCommPipe.COMparity
         ParityCombo.Items.Clear()
         ParityCombo.Items.Add("N")
         ParityCombo.Items.Add("O")
@@ -638,6 +639,7 @@ Partial Public Class Manager
         ParityCombo.Items.Add("M")
         ParityCombo.Items.Add("S")
         ParityCombo.SelectedIndex = 0
+        MyCommPipe.COMparity = Parity
         ParityCombo.Visible = True
         StopUD.Minimum = 1
         StopUD.Maximum = 2
@@ -732,10 +734,12 @@ Partial Public Class Manager
             ' text width. MeasureString returns a Single, which VB converts to an Integer on
             ' assignment.
             Label5.Width = g.MeasureString(Label5.Text, Label5.Font).Width
+            g.Dispose()
             Label5.Location = New Point(CInt(TCPhostIP.Location.X + (TCPhostIP.Size.Width / 2) - Label5.Size.Width / 2), Label5.Location.Y)
             Label30.Text = "Port Number"
             g = Label30.CreateGraphics
             Label30.Width = g.MeasureString(Label30.Text, Label30.Font).Width
+            g.Dispose()
             Label30.Location = New Point(CInt(TCPportNumBox.Location.X + ((TCPportNumBox.Size.Width / 2) - Label30.Size.Width / 2)), Label30.Location.Y)
 
         Catch ex As Exception
@@ -831,10 +835,12 @@ Partial Public Class Manager
 
             g = Label5.CreateGraphics
             Label5.Width = g.MeasureString(Label5.Text, Label5.Font).Width
+            g.Dispose()
             Label5.Location = New Point(CInt(TCPServerIP.Location.X + (TCPServerIP.Size.Width / 2) - Label5.Size.Width / 2), Label5.Location.Y)
             Label30.Text = "Port Number"
             g = Label30.CreateGraphics
             Label30.Width = g.MeasureString(Label30.Text, Label30.Font).Width
+            g.Dispose()
             Label30.Location = New Point(CInt(TCPportNumBox.Location.X + ((TCPportNumBox.Size.Width / 2) - Label30.Size.Width / 2)), Label30.Location.Y)
 
         Catch ex As Exception
