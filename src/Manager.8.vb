@@ -668,7 +668,7 @@ Partial Public Class Manager
     GB_SerialPortGroup.Enabled = True
 
     'Frequency range / subbands
-    If Rad.LowerBandFreq.IntValue > 0 And Rad.LowerBandFreq.IntValue > 0 Then
+    If Rad.LowerBandFreq.IntValue > 0 And Rad.UpperBandFreq.IntValue > 0 Then
       FreqRangeText.Text = "Band: " + Rad.LowerBandFreq.Value + "MHz - " + Rad.UpperBandFreq.Value + "MHz"
       FreqRangeText.ForeColor = Color.Black
       BandFreqLabel.Text = Rad.LowerBandFreq.Value + "-" + Rad.UpperBandFreq.Value
