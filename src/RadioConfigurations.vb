@@ -1800,7 +1800,6 @@ Module RadioConfigurations
             p.BaudRate.Add("7", "115200")
 
             radio.ComPorts.Add(p)
-            radio.ComPorts.Add(p)
 
 
             Dim b As New BaudRateType
@@ -2031,7 +2030,6 @@ Module RadioConfigurations
             p.BaudRate.Add("7", "115200")
 
             radio.ComPorts.Add(p)
-            radio.ComPorts.Add(p)
 
             Dim b As New BaudRateType
             radio.GPSfeatures = New GPSparamters
@@ -2242,7 +2240,6 @@ Module RadioConfigurations
             p.BaudRate.Add("6", "57600")
             p.BaudRate.Add("7", "115200")
 
-            radio.ComPorts.Add(p)
             radio.ComPorts.Add(p)
 
             Dim b As New BaudRateType
