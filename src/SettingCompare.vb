@@ -38,6 +38,7 @@ Public Class SettingCompare
         If fileSettings Is Nothing Then
             Return
         End If
+        settingCompareGridView.Rows.Clear()
         ScanForSettings(fileSettings, 0)
     End Sub
     ''' <summary>
