@@ -146,10 +146,10 @@ Public Class Spectrum
     Dim mark As Rectangle = New Rectangle(-3, 0, 6, 6)
 
     Select Case NumberOfFreq.Value
-      Case Is < 20
-        Paintbrush.Width = 6
       Case Is < 4
         Paintbrush.Width = 10
+      Case Is < 20
+        Paintbrush.Width = 6
       Case Else
         Paintbrush.Width = 4
 
@@ -190,7 +190,7 @@ Public Class Spectrum
       Try
         If Channelized.Checked Then 'channelized
 
-          P1.X = Xaxis / NumberOfFreq.Value * (Display.Width / 2)
+          P1.X = Xaxis / NumberOfFreq.Value * Display.Width
 
         Else
 
@@ -245,7 +245,7 @@ Public Class Spectrum
       Try
         If Channelized.Checked Then 'channelized
 
-          P1.X = Xaxis / NumberOfFreq.Value * (Display.Width / 2)
+          P1.X = Xaxis / NumberOfFreq.Value * Display.Width
 
         Else
 
@@ -280,6 +280,10 @@ Public Class Spectrum
       KHZperFreq.Text = Format((Span.Value / NumberOfFreq.Value), "##0.#") + "kHz per freq."
     End If
 
+    Paintbrush.Dispose()
+    whitePen.Dispose()
+    MaxPen.Dispose()
+    MarkPen.Dispose()
   End Sub
 
   Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -290,6 +294,7 @@ Public Class Spectrum
   Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
     ' Each press restarts the sweep at slot 0 and clears the reply flag and watchdog before
     ' Running is toggled.
+    SAdisplay(CurrentReadingIndex).Requesed = False
     CurrentReadingIndex = 0
     Manager.RSSIval.Tag = False
     SpecAnTimer = 0
@@ -447,6 +452,7 @@ Public Class Spectrum
       PrintLine(16, MyReading)
 
     Catch ex As Exception
+      FileLabel.Text = ex.Message
 
     End Try
     ' Runs even after a failed write, so file 16 is never left open.
