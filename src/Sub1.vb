@@ -433,8 +433,8 @@ Module Sub1
 
             ParseCSV = New ArrayList
 
-            Replace(S, vbCr, ",")
-            Replace(S, Chr(10), "")
+            S = Replace(S, vbCr, ",")
+            S = Replace(S, Chr(10), "")
             ' N counts every piece, empty ones included, so at most 50 pieces are examined and
             ' anything after the fiftieth is dropped.
             Do While S.Length > 0 And N < 50
@@ -624,7 +624,7 @@ Module Sub1
         ' string. For "a, bb ,c" with Indx 2, L is 3 and P is 6, and Mid gives " bb ", which trims
         ' to "bb".
         P = InStr(L, S, ",") - 1
-        If P <= 0 Then P = Len(S)
+        If P < 0 Then P = Len(S)
         GetCSWord = Trim(Mid(S, L, P - L + 1))
     End Function
 
@@ -666,7 +666,7 @@ L0:
             ' Whole hours come off first and the remainder splits into minutes and seconds. For
             ' 3725, that gives 1 hour, 125 leftover seconds, 2 minutes and 5 seconds, so the
             ' result is "1:02:05". For 2703 the result is "45:03".
-            If sec > 3600 Then hrs = Math.Truncate(sec / 3600.0)
+            If sec >= 3600 Then hrs = Math.Truncate(sec / 3600.0)
             Dim sec2 As Integer = sec - hrs * 3600
             mins = Math.Truncate(sec2 / 60.0)
             secs = sec - (hrs * 3600 + mins * 60)
