@@ -13,6 +13,23 @@
 ''' </summary>
 Module Subs
 
+    Private ListBoxHandlers As New System.Collections.Generic.Dictionary(Of CheckedListBox, EventHandler)
+
+    Private Sub AttachListBoxHandler(cb As CheckedListBox, h As EventHandler)
+        Dim OldHandler As EventHandler = Nothing
+        If ListBoxHandlers.TryGetValue(cb, OldHandler) Then
+            RemoveHandler cb.SelectedValueChanged, OldHandler
+        End If
+        AddHandler cb.SelectedValueChanged, h
+        ListBoxHandlers(cb) = h
+    End Sub
+
+    Private Sub InvertBoolean(sender As Object, e As ConvertEventArgs)
+        If TypeOf e.Value Is Boolean Then
+            e.Value = Not CBool(e.Value)
+        End If
+    End Sub
+
     ''' <summary>
     ''' Fills the command queue for a full read in a fixed order: serial number, firmware version
     ''' and frequency list first, then per-channel reads in expert view, the repeater table, the
@@ -382,7 +399,7 @@ Module Subs
                 Dim I As Integer
                 Fb = New Binding("Checked", fl, "DescriptionText", False, DataSourceUpdateMode.OnPropertyChanged)
                 I = 0
-                AddHandler cb.SelectedValueChanged, AddressOf fl.SelectedValueChanged
+                AttachListBoxHandler(cb, AddressOf fl.SelectedValueChanged)
                 cb.DataSource = fl.FeatureList
                 cb.DisplayMember = "DescriptionText"
 
@@ -448,7 +465,7 @@ Module Subs
                 Dim I As Integer
                 Fb = New Binding("Checked", bms, "Description", False, DataSourceUpdateMode.OnPropertyChanged)
                 I = 0
-                AddHandler cb.SelectedValueChanged, AddressOf bms.SelectedValueChanged
+                AttachListBoxHandler(cb, AddressOf bms.SelectedValueChanged)
                 cb.DataSource = bms.BitList
                 cb.DisplayMember = "ListedText"
 
@@ -552,6 +569,8 @@ Module Subs
                 Fb = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
             Else
                 Fb = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
+                AddHandler Fb.Format, AddressOf InvertBoolean
+                AddHandler Fb.Parse, AddressOf InvertBoolean
             End If
 
             If ft Is Nothing Then
@@ -1173,7 +1192,7 @@ Module Subs
         '
         Dim I As Integer
         I = 1
-        Do Until I >= 200
+        Do Until I > 200
             CommandQueue(I).EntryInQueue = False
             CommandQueue(I).CommandToSend = ""
             CommandQueue(I).ParameterToSend = ""
@@ -1758,10 +1777,10 @@ Module Subs
             End While
 
             For I = 0 To S.Length - 1
-                If Asc(S(I)) > 50 Then
-                    J = J * 16 + (Asc((S(I))) - 65) + 10
+                If Asc(S(I)) > 49 Then
+                    Return False
                 Else
-                    J = J * 16 + (Asc((S(I))) - 48)
+                    J = J * 2 + (Asc((S(I))) - 48)
                 End If
             Next I
             RetVal = J
@@ -1839,7 +1858,7 @@ Module Subs
         Dim Q As Integer
 
         If ival = 0 Then
-            Return "0"
+            Return "0".PadLeft(Math.Max(Bytes, 1), "0"c)
         Else
             Try
                 While (ival <> 0)
