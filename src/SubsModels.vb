@@ -42,14 +42,19 @@ Module SubsModels
                 ' ab12", then "AB12".
                 modelString = m.Remove(0, indx).Trim.ToUpper
                 For Each display In MyRadios
+                    If display.ModelNumber IsNot Nothing AndAlso display.ModelNumber.Value.ToUpper.Trim = modelString Then
+                        Return display.ModelNumber.Value
+                    End If
+                Next
+                For Each display In MyRadios
                     If display.ModelNumber IsNot Nothing Then
                         If display.ModelNumber.Value.ToUpper.Trim = modelString Then
                             Return display.ModelNumber.Value
                         Else ' try to find if its close and only letting it slide if at least 3 chaacteros in word were a match
                             ' A list entry whose upper-cased model number merely contains the
                             ' stripped text counts when that text has at least 3 characters; for
-                            ' example "AB1" matches "XAB12". Entries are tried in list order, so
-                            ' such a partial match can be returned before a later exact one.
+                            ' example "AB1" matches "XAB12". Exact matches are checked over the
+                            ' whole list first, so a partial match is returned only when none exists.
                             If modelString.Length >= 3 And display.ModelNumber.Value.ToUpper.Contains(modelString) Then
                                 Return display.ModelNumber.Value
                             End If
