@@ -59,10 +59,12 @@ Public Class TechTable
                                 MyGridRowValue.ParamText = ""
                             End If
 
-                            ' A RowNumber that is negative or past the 100-row cap throws here,
-                            ' and the empty Catch leaves the rest of the records unloaded.
-                            ValuesGrid.Rows(MyGridRowValue.RowNumber).Cells(0).Value = MyGridRowValue.CommandText
-                            ValuesGrid.Rows(MyGridRowValue.RowNumber).Cells(1).Value = MyGridRowValue.ParamText
+                            ' A RowNumber that is negative or past the 100-row cap has no grid
+                            ' row, so that record is skipped and the rest are still loaded.
+                            If MyGridRowValue.RowNumber >= 0 And MyGridRowValue.RowNumber < ValuesGrid.Rows.Count Then
+                                ValuesGrid.Rows(MyGridRowValue.RowNumber).Cells(0).Value = MyGridRowValue.CommandText
+                                ValuesGrid.Rows(MyGridRowValue.RowNumber).Cells(1).Value = MyGridRowValue.ParamText
+                            End If
 
                         Next
 
@@ -232,9 +234,10 @@ Public Class TechTable
         MyXML = New RadioManager.XMLsaver()
 
         Try
-            ' If the write fails, the Catch leaves without any message.
+            ' If the write fails, the Catch shows the error and leaves.
             MyXML.SaveToXML(GricValFname, MyCommands, MyCommands.GetType)
         Catch ex As Exception
+            MsgBox(ex.Message)
             Exit Sub
         End Try
 
