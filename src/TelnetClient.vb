@@ -77,7 +77,9 @@ Public Class TelnetClient
         Try
             If InQ.Count > 0 Then
                 Length = InQ.Count
-                BufferData = DirectCast(InQ.Dequeue(), Byte())
+                SyncLock InQ.SyncRoot
+                    BufferData = DirectCast(InQ.Dequeue(), Byte())
+                End SyncLock
                 Length = BufferData.Length
                 ReDim b(0 To Length - 1)
                 index = 0
@@ -101,7 +103,10 @@ Public Class TelnetClient
     Public Function Read(ByRef s As String) As Integer
         Try
             If InQ.Count > 0 Then
-                Dim data As Byte() = DirectCast(InQ.Dequeue(), Byte())
+                Dim data As Byte()
+                SyncLock InQ.SyncRoot
+                    data = DirectCast(InQ.Dequeue(), Byte())
+                End SyncLock
                 If data.Count > 0 Then
                     s = System.Text.Encoding.UTF8.GetString(data, 0, data.Length)
                     Return s.Length
@@ -135,6 +140,7 @@ Public Class TelnetClient
                 'Add data to our out queue
                 OutQ.Enqueue(bytData)
             End SyncLock
+            Return True
 
         Catch ex As Exception
 
@@ -161,6 +167,7 @@ Public Class TelnetClient
                 'Add data to our out queue
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
         Catch ex As Exception
         End Try
     End Function
@@ -175,6 +182,7 @@ Public Class TelnetClient
                 'Add data to our out queue
                 OutQ.Enqueue(byTemp)
             End SyncLock
+            Return True
         Catch ex As Exception
         End Try
 
@@ -297,6 +305,7 @@ Public Class TelnetClient
                     If OKtoConnect = True And OKtoRun = True And ClientSocket.Client IsNot Nothing Then
                         ConnectionErrorText = ""
                         Try
+                            ClientSocket.Close()
                             ClientSocket = New System.Net.Sockets.TcpClient
                             ClientSocket.Connect(IPaddress, IPport)
                             If ClientSocket.Client IsNot Nothing Then
@@ -384,12 +393,14 @@ Public Class TelnetClient
                                 ReDim Preserve GPSbuffer(0 To BytesRead - 1)
 
                                 'Store this in the queue 
-                                InQ.Enqueue(GPSbuffer)
-                                ' Only the newest 20 chunks are kept; older unread data is
-                                ' dropped.
-                                While InQ.Count > 20 'should not get this long but just in case take care of it now
-                                    InQ.Dequeue()
-                                End While
+                                SyncLock InQ.SyncRoot
+                                    InQ.Enqueue(GPSbuffer)
+                                    ' Only the newest 20 chunks are kept; older unread data is
+                                    ' dropped.
+                                    While InQ.Count > 20 'should not get this long but just in case take care of it now
+                                        InQ.Dequeue()
+                                    End While
+                                End SyncLock
                             End If
                         End If
                     End If
