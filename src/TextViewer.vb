@@ -12,7 +12,7 @@ Public Class TextViewer
 
     Private Sub TextViewer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling keeps this instance and its text alive, so it can be shown again.
-        e.Cancel = True
+        e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         Me.Hide()
     End Sub
 
@@ -20,13 +20,9 @@ Public Class TextViewer
 
     End Sub
     Public Sub BasicASCII()
+        RichTextBox1.Clear()
         For i As Integer = 1 To 127
-            For ii As Integer = 1 To 4
-                For iii As Integer = 1 To 32
-                    RichTextBox1.Text = i & " = " & Asc(i) & vbCrLf
-                Next
-
-            Next
+            RichTextBox1.Text &= i & " = " & Chr(i) & vbCrLf
         Next
     End Sub
     Public Sub ExtnddASCII()
@@ -54,6 +50,7 @@ Public Class TextViewer
         Me.Controls.Add(ASCIIboxOBJCT)
         If (extASCII = False) Then
             BasicASCII()
+            ASCIIboxOBJCT.Items.AddRange(RichTextBox1.Lines)
         Else
             ExtnddASCII()
         End If
