@@ -212,6 +212,7 @@ Public Class TDMAparameters
     ''' </summary>
     Public Sub Copy(ByRef tdp As TDMAparameters)
         Try
+            If SlotTime Is Nothing = False Then SlotTime = tdp.SlotTime
             If EpochTime Is Nothing = False Then EpochTime = tdp.EpochTime
             If SlotQuantity Is Nothing = False Then SlotQuantity = tdp.SlotQuantity
             If SlotNumber Is Nothing = False Then SlotNumber = tdp.SlotNumber
