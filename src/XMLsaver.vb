@@ -23,12 +23,12 @@ Public Class XMLsaver
     End Sub
 
     Public Sub SaveToXML(ByVal fname As String, ByRef obj As Object, ByRef t As Type)
+        ' The serializer is built for t, not for obj's runtime type, so obj must be of type t
+        ' or a type that t's serializer knows. It is built before the stream, so a type it
+        ' cannot serialize leaves no file open.
+        Dim xmlSerial As New System.Xml.Serialization.XmlSerializer(t)
         ' Create a stream
         Dim f As New StreamWriter(fname)
-        ' The serializer is built for t, not for obj's runtime type, so obj must be of type t
-        ' or a type that t's serializer knows.
-        Dim xmlSerial As New System.Xml.Serialization.XmlSerializer(t)
-
         Try
             xmlSerial.Serialize(f, obj)
 
