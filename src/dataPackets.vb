@@ -6,6 +6,7 @@ Class DataPackets
     Public PackIDX As Integer = 0   'index to send next
     Public SmallestLen As Integer = 0
     Public OldestIDX As Integer = -1
+    Private NextIDX As Integer = 0
     Public Packets As New Dictionary(Of Integer, DataPacket)
     ''' <summary>
     ''' Stores a copy of the first sz bytes under PacketNum and replaces any entry with the same
@@ -14,6 +15,7 @@ Class DataPackets
     Public Sub AddPacket(ByRef bt As Byte(), ByRef sz As Integer, ByVal PacketNum As Integer)
         Dim itm As New DataPacket
         itm.Number = PacketNum
+        itm.IDX = NextIDX : NextIDX += 1
         ReDim itm.bytes(sz)
         Array.Copy(bt, itm.bytes, sz)
         If Packets.ContainsKey(PacketNum) Then
@@ -83,7 +85,7 @@ End Class
 Class DataPacket
     Public Number As Integer = 0
     ''' <summary>
-    ''' DeleteOldest orders entries by this value, and AddPacket leaves it at 0.
+    ''' DeleteOldest orders entries by this value, and AddPacket sets it from a count that rises with each add.
     ''' </summary>
     Public IDX As Integer = 0
     Public bytes As Byte()
