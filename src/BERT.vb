@@ -320,7 +320,7 @@ Public Class BERT
     ''' again by SHowBert.
     ''' </summary>
     Private Sub BERT_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
+        e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         Me.Hide()
     End Sub
 

@@ -125,7 +125,7 @@ Public Class FirmwareUpdate
             TransferStatusText.Text = ""
             Me.Hide()
             BootloaderState = BootStates.GOTO_IDLE
-            e.Cancel = True
+            e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         Catch ex As Exception
 
         End Try

@@ -14,10 +14,10 @@ Public Class IDlist
 
     Private Sub IDlist_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
-            ' Closing is cancelled and the form only hidden, so the same instance and its running
+            ' A user's close is cancelled and the form only hidden, so the same instance and its running
             ' timer are kept for the next show.
             Me.Hide()
-            e.Cancel = True
+            e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         Catch ex As Exception
         End Try
     End Sub

@@ -60,7 +60,7 @@ Public Class Logger
     Private Sub Logger_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cancelling the close keeps this instance and its settings so the window can be shown
         ' again.
-        e.Cancel = True
+        e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         BinaryLogging = False
         Timer1.Enabled = False
         If objStreamWriter IsNot Nothing Then

@@ -196,7 +196,7 @@ Public Class SerialViewer
 
         ' Cancelling the close and hiding keeps this form and its grids alive, so it can be shown
         ' again with its data and counters intact.
-        e.Cancel = True
+        e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         Me.Hide()
 
     End Sub

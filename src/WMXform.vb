@@ -329,7 +329,7 @@ Public Class WMXform
         RaiseEvent WMXReceived(GoodMsg, S)
     End Sub
     Private Sub WMXform_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
+        e.Cancel = (e.CloseReason = CloseReason.UserClosing)
         Me.Hide()
     End Sub
     Public Sub got_data(ByRef WXmsg As WMSpacket, ByRef Mssg As String) Handles Me.WMXReceived
