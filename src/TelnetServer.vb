@@ -74,13 +74,17 @@ Public Class TelnetServer
         Dim ret As Integer = 0
         Try
             If InQ.Count > 0 Then
-                b = CType(InQ.Dequeue, Byte())
+                SyncLock InQ.SyncRoot
+                    b = CType(InQ.Dequeue, Byte())
+                End SyncLock
                 ret = b.Count
             End If
             While InQ.Count > 0
                 Dim c() As Byte
                 Dim bp As Integer
-                c = CType(InQ.Dequeue, Byte())
+                SyncLock InQ.SyncRoot
+                    c = CType(InQ.Dequeue, Byte())
+                End SyncLock
                 bp = b.Count
                 ' A chunk is appended only when both b and the chunk are non-empty.
                 If b.Count > 0 And c.Count > 0 Then
@@ -149,6 +153,7 @@ Public Class TelnetServer
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
         Catch ex As Exception
 
         End Try
@@ -168,6 +173,7 @@ Public Class TelnetServer
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
         Catch ex As Exception
 
         End Try
@@ -185,6 +191,7 @@ Public Class TelnetServer
             SyncLock OutQ.SyncRoot
                 OutQ.Enqueue(b)
             End SyncLock
+            Return True
         Catch ex As Exception
 
         End Try
@@ -419,13 +426,17 @@ Public Class TelnetServer
                                     ' arrive, databyte ends with exactly 5 elements.
                                     databyte = memdata.ToArray
                                     ReDim Preserve databyte(0 To cou - 1)
-                                    InQ.Enqueue(databyte)
+                                    SyncLock InQ.SyncRoot
+                                        InQ.Enqueue(databyte)
+                                    End SyncLock
                                 End If
                                 ' Keeps only the newest 20 chunks, so unread older data is dropped
                                 ' if callers do not call Read often enough.
-                                While (InQ.Count > 20)
-                                    InQ.Dequeue()
-                                End While
+                                SyncLock InQ.SyncRoot
+                                    While (InQ.Count > 20)
+                                        InQ.Dequeue()
+                                    End While
+                                End SyncLock
                             Else
                             End If
                         Else
