@@ -288,6 +288,7 @@ Partial Public Class Manager
             StatusTextTop.AutoSize = False
             Dim T = StatusTextTop.CreateGraphics()
             StatusTextTop.Width = T.MeasureString(StatusTextTop.Text, StatusTextTop.Font).Width
+            T.Dispose()
         End If
 
         ' "/" gives a Double that is rounded back to an Integer. A 201-pixel label gives 100.5,
