@@ -889,7 +889,7 @@ Module Subs
                 combo.DisplayMember = "ListedText"
 
                 ' The match is made on Value, but the combo is then positioned by that entry's
-                ' DescriptionText through PositionCombo's prefix search; if nothing matches or
+                ' DescriptionText through PositionCombo's search; if nothing matches or
                 ' nothing ends up selected, the first item is chosen.
                 If fl.FeatureList.Count > 0 Then
                     For Each CurSetting In fl.FeatureList
@@ -1078,8 +1078,9 @@ Module Subs
     End Sub
 
     ''' <summary>
-    ''' FindString finds the first item whose text starts with Txt, ignoring case; if it fails, a
-    ''' case-sensitive StartsWith scan runs, and when that also finds nothing index 0 is selected.
+    ''' FindStringExact finds an item equal to Txt, else FindString the first item whose text
+    ''' starts with Txt, both ignoring case; if they fail, a case-sensitive StartsWith scan runs,
+    ''' and when that also finds nothing index 0 is selected.
     ''' An empty combo leaves Found at 0, which is not below Items.Count, so -1 is returned.
     ''' </summary>
     Public Function PositionCombo(ByVal Comb As ComboBox, ByVal Txt As String) As Integer
@@ -1098,7 +1099,8 @@ Module Subs
         Dim I As Integer
 
         Try
-            Found = Comb.FindString(Txt)
+            Found = Comb.FindStringExact(Txt)
+            If Found < 0 Then Found = Comb.FindString(Txt)
             If Found < 0 Then
                 Found = 0
                 For I = 0 To Comb.Items.Count - 1
