@@ -14,6 +14,7 @@
 Module Subs
 
     Private ListBoxHandlers As New System.Collections.Generic.Dictionary(Of CheckedListBox, EventHandler)
+    Private ComboHandlers As New System.Collections.Generic.Dictionary(Of ComboBox, EventHandler)
 
     Private Sub AttachListBoxHandler(cb As CheckedListBox, h As EventHandler)
         Dim OldHandler As EventHandler = Nothing
@@ -864,9 +865,11 @@ Module Subs
                 ' Detaching the handler before the selection moves keeps the setting from reacting
                 ' to the positioning below, and together with the AddHandler further down stops
                 ' repeated calls from leaving several copies attached; removing a handler that is
-                ' not attached does nothing.
+                ' not attached does nothing. The handler of the list last shown in the combo, such
+                ' as another model's, is removed as well.
                 RemoveHandler combo.SelectedIndexChanged, AddressOf fl.ComboBox_SelectedIndexChanged
                 RemoveHandler combo.SelectedIndexChanged, AddressOf fl.ComboBox_SelectedIndexChanged
+                If ComboHandlers.ContainsKey(combo) Then RemoveHandler combo.SelectedIndexChanged, ComboHandlers(combo)
                 combo.Enabled = False
             Catch ex As Exception
 
@@ -904,6 +907,7 @@ Module Subs
                 End If
 
                 AddHandler combo.SelectedIndexChanged, AddressOf fl.ComboBox_SelectedIndexChanged
+                ComboHandlers(combo) = AddressOf fl.ComboBox_SelectedIndexChanged
 
                 If fl.Expert Then
                     combo.Visible = (Manager.MyAppSettings.ViewMode = Manager.viewMODES.EXPERT)
