@@ -77,6 +77,7 @@ Public Class GPSparamters
             If NMEAout Is Nothing = False Then NMEAout.Copy(inf.NMEAout)
             If GPSmodes Is Nothing = False Then GPSmodes.Copy(inf.GPSmodes)
             If NMEArate Is Nothing = False Then NMEArate.Copy(inf.NMEArate)
+            If NMEAmask Is Nothing = False Then NMEAmask.Copy(inf.NMEAmask)
             If TXrate Is Nothing = False Then TXrate.Copy(inf.TXrate)
             If IDLErate Is Nothing = False Then IDLErate.Copy(inf.IDLErate)
             If ProxTrigger Is Nothing = False Then ProxTrigger.Copy(inf.ProxTrigger)
