@@ -1406,6 +1406,7 @@ Public Class WMXform
                         timeIndex = 0
                 End Select
             End While
+            fileStream2.Close()
             useParserTime = False
 
             If Not logPackage Is Nothing Then
