@@ -84,6 +84,19 @@ Public Class CommandModeTests
             Assert.True(Took(link, "MODEL"))
             Assert.Equal("RV-M8S", link.Form.ModelNumBox.Text)
         End Using
+        ' RV-M8S stands before RV-M8 in the model list; the whole name wins over the partial one.
+        Using link As New RadioHarness("--ok-only", "--model", "RV-M8")
+            Assert.True(link.Discover())
+            Assert.Equal("RV-M8", CurrentRadio.ModelNumber.Value)
+            Assert.Equal("RV-M8", link.Form.ModelNumBox.Text)
+        End Using
+        ' A model the program doesn't know ends the search instead of holding it.
+        Using link As New RadioHarness("--ok-only", "--model", "RV-X9")
+            CurrentOperation = COperation.qSearchRadio
+            ComState = csSTATE.OPEN_CONNECTION
+            Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE, 15))
+            Assert.Equal("Could not find a radio.", link.Form.StatusTextTop.Text)
+        End Using
     End Sub
 
     <Fact>
@@ -235,6 +248,7 @@ Public Class CommandModeTests
                 Assert.True(RadioHarness.Pump(AddressOf Done))
             Next
             Assert.Contains("SERIAL ATBD 3", f.TextBoxCommchars.Text)
+            Assert.False(RadioIsTransmitting)
             For Each line As String In {"Stat", "Stat 1", "Stat 2", "ATRT", "AT$P", "ATRQ", "ATPO 10", "ATPO 100", "ATTD 1", "ATTD 7", "ATTD 3", "ATTD 8"}
                 Assert.True(Took(link, line), line)
             Next
@@ -244,6 +258,10 @@ Public Class CommandModeTests
             f.Balance.Focus()
             f.Balance.Value = 12
             Assert.True(RadioHarness.Pump(Function() Took(link, "ATR9 12")))
+            Assert.True(RadioHarness.Pump(AddressOf Done))
+            f.LowBalance.Focus()
+            f.LowBalance.Value = 7
+            Assert.True(RadioHarness.Pump(Function() Took(link, "ATRL 7")))
             f.atctFixTime.Text = "50"
             f.resetATCTButton.PerformClick()
             Assert.True(RadioHarness.Pump(Function() Took(link, "ATCT 60000")))
@@ -289,16 +307,20 @@ Public Class CommandModeTests
         Dim port As Integer
         Using link As New RadioHarness()
             port = link.Port
+            FirmwareUpdate.DirectoryName = "C:\fw"
         End Using
         Assert.Contains("CommMode, TCPclient", File.ReadAllLines(ManagerConfigFile))
         HostIPaddress = ""
         HostPortNumber = 2
+        FirmwareUpdate.DirectoryName = ""
         Dim form As Manager = RadioManager.My.MyProject.Forms.Manager
         form.Show()
         Assert.Equal("127.0.0.1", HostIPaddress)
         Assert.Equal(port, HostPortNumber)
         Assert.Equal("TCP Client", form.ComPortList.SelectedItem)
         Assert.Equal(CommunicationPipe.CommunicationMethod.TCPclient, form.MyCommPipe.MyCommMethod)
+        ' The folder's drive colon doesn't split the line.
+        Assert.Equal("C:\fw", FirmwareUpdate.DirectoryName)
         form.Close()
     End Sub
 

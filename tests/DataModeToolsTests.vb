@@ -207,6 +207,13 @@ Public Class DataModeToolsTests
         Assert.Equal(file, Manager.MyLogger.TB_LogFileName.Text)
         Assert.True(Manager.MyLogger.CB_InsertTimestamp.Checked)
         Assert.Equal(42, Manager.MyLogger.UD_StampInterval.Value)
+        ' A file in a folder not made yet: Start makes the folder and the file.
+        Dim fresh As String = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString, "x.log")
+        Manager.MyLogger.TB_LogFileName.Text = fresh
+        Manager.MyLogger.BUT_StartLog.PerformClick()
+        Manager.MyLogger.BUT_StartLog.PerformClick()
+        Assert.True(IO.File.Exists(fresh))
+        IO.Directory.Delete(IO.Path.GetDirectoryName(fresh), True)
         IO.File.Delete(Manager.MyLogger.MySettingsFileName)
         IO.File.Delete(file)
         Manager.MyLogger.Dispose()

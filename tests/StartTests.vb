@@ -101,6 +101,10 @@ Public Class StartTests
         Assert.Equal(19200, form.MyCommPipe.COMbaud)
         Assert.Equal("E", form.MyCommPipe.COMparity)
         Assert.Equal(2, form.MyCommPipe.COMstop)
+        ' Another port keeps the chosen parity.
+        form.ComPortList.Items.Add("COM78")
+        form.ComPortList.SelectedItem = "COM78"
+        Assert.Equal("E", form.MyCommPipe.COMparity)
         form.OnLineButton.PerformClick()
         Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.WAITING_TO_CONNECT, 2))
         Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE, 10))

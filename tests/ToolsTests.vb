@@ -127,6 +127,13 @@ Public Class ToolsTests
         Assert.Contains("RSSI=-69", parser.RTB_Parser.Text)
         Assert.Contains("{ device = 6 }", parser.RTB_Parser.Text)
         Assert.Contains("{ Serial Number = 19018564d 1223344h }", parser.RTB_Parser.Text)
+        ' Back to back, the second packet's SOH shows the first and starts the second.
+        parser.AddText(10)
+        For Each b As Byte In packet.Concat(packet)
+            parser.AddText(b)
+        Next
+        parser.AddText(13)
+        Assert.Equal("3", parser.MessageCount.Text)
         parser.Dispose()
     End Sub
 
@@ -159,6 +166,8 @@ Public Class ToolsTests
             link.Form.ToolStripMenuItem3.PerformClick()
             link.Form.SettingComparisonMenuItem.PerformClick()
             Dim window As SettingCompare = Application.OpenForms.OfType(Of SettingCompare).Single
+            RadioHarness.AnswerDialog("Open", path)
+            window.loadFileSettingsButton.PerformClick()
             RadioHarness.AnswerDialog("Open", path)
             window.loadFileSettingsButton.PerformClick()
             Dim rows = window.settingCompareGridView.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow)
