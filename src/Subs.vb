@@ -13,6 +13,24 @@
 ''' </summary>
 Module Subs
 
+    Private ListBoxHandlers As New System.Collections.Generic.Dictionary(Of CheckedListBox, EventHandler)
+    Private ComboHandlers As New System.Collections.Generic.Dictionary(Of ComboBox, EventHandler)
+
+    Private Sub AttachListBoxHandler(cb As CheckedListBox, h As EventHandler)
+        Dim OldHandler As EventHandler = Nothing
+        If ListBoxHandlers.TryGetValue(cb, OldHandler) Then
+            RemoveHandler cb.SelectedValueChanged, OldHandler
+        End If
+        AddHandler cb.SelectedValueChanged, h
+        ListBoxHandlers(cb) = h
+    End Sub
+
+    Private Sub InvertBoolean(sender As Object, e As ConvertEventArgs)
+        If TypeOf e.Value Is Boolean Then
+            e.Value = Not CBool(e.Value)
+        End If
+    End Sub
+
     ''' <summary>
     ''' Fills the command queue for a full read in a fixed order: serial number, firmware version
     ''' and frequency list first, then per-channel reads in expert view, the repeater table, the
@@ -382,7 +400,7 @@ Module Subs
                 Dim I As Integer
                 Fb = New Binding("Checked", fl, "DescriptionText", False, DataSourceUpdateMode.OnPropertyChanged)
                 I = 0
-                AddHandler cb.SelectedValueChanged, AddressOf fl.SelectedValueChanged
+                AttachListBoxHandler(cb, AddressOf fl.SelectedValueChanged)
                 cb.DataSource = fl.FeatureList
                 cb.DisplayMember = "DescriptionText"
 
@@ -448,7 +466,7 @@ Module Subs
                 Dim I As Integer
                 Fb = New Binding("Checked", bms, "Description", False, DataSourceUpdateMode.OnPropertyChanged)
                 I = 0
-                AddHandler cb.SelectedValueChanged, AddressOf bms.SelectedValueChanged
+                AttachListBoxHandler(cb, AddressOf bms.SelectedValueChanged)
                 cb.DataSource = bms.BitList
                 cb.DisplayMember = "ListedText"
 
@@ -552,6 +570,8 @@ Module Subs
                 Fb = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
             Else
                 Fb = New Binding("Checked", ft, "ValueProp", False, DataSourceUpdateMode.OnPropertyChanged)
+                AddHandler Fb.Format, AddressOf InvertBoolean
+                AddHandler Fb.Parse, AddressOf InvertBoolean
             End If
 
             If ft Is Nothing Then
@@ -845,9 +865,11 @@ Module Subs
                 ' Detaching the handler before the selection moves keeps the setting from reacting
                 ' to the positioning below, and together with the AddHandler further down stops
                 ' repeated calls from leaving several copies attached; removing a handler that is
-                ' not attached does nothing.
+                ' not attached does nothing. The handler of the list last shown in the combo, such
+                ' as another model's, is removed as well.
                 RemoveHandler combo.SelectedIndexChanged, AddressOf fl.ComboBox_SelectedIndexChanged
                 RemoveHandler combo.SelectedIndexChanged, AddressOf fl.ComboBox_SelectedIndexChanged
+                If ComboHandlers.ContainsKey(combo) Then RemoveHandler combo.SelectedIndexChanged, ComboHandlers(combo)
                 combo.Enabled = False
             Catch ex As Exception
 
@@ -870,7 +892,7 @@ Module Subs
                 combo.DisplayMember = "ListedText"
 
                 ' The match is made on Value, but the combo is then positioned by that entry's
-                ' DescriptionText through PositionCombo's prefix search; if nothing matches or
+                ' DescriptionText through PositionCombo's search; if nothing matches or
                 ' nothing ends up selected, the first item is chosen.
                 If fl.FeatureList.Count > 0 Then
                     For Each CurSetting In fl.FeatureList
@@ -885,6 +907,7 @@ Module Subs
                 End If
 
                 AddHandler combo.SelectedIndexChanged, AddressOf fl.ComboBox_SelectedIndexChanged
+                ComboHandlers(combo) = AddressOf fl.ComboBox_SelectedIndexChanged
 
                 If fl.Expert Then
                     combo.Visible = (Manager.MyAppSettings.ViewMode = Manager.viewMODES.EXPERT)
@@ -1059,8 +1082,9 @@ Module Subs
     End Sub
 
     ''' <summary>
-    ''' FindString finds the first item whose text starts with Txt, ignoring case; if it fails, a
-    ''' case-sensitive StartsWith scan runs, and when that also finds nothing index 0 is selected.
+    ''' FindStringExact finds an item equal to Txt, else FindString the first item whose text
+    ''' starts with Txt, both ignoring case; if they fail, a case-sensitive StartsWith scan runs,
+    ''' and when that also finds nothing index 0 is selected.
     ''' An empty combo leaves Found at 0, which is not below Items.Count, so -1 is returned.
     ''' </summary>
     Public Function PositionCombo(ByVal Comb As ComboBox, ByVal Txt As String) As Integer
@@ -1079,7 +1103,8 @@ Module Subs
         Dim I As Integer
 
         Try
-            Found = Comb.FindString(Txt)
+            Found = Comb.FindStringExact(Txt)
+            If Found < 0 Then Found = Comb.FindString(Txt)
             If Found < 0 Then
                 Found = 0
                 For I = 0 To Comb.Items.Count - 1
@@ -1173,7 +1198,7 @@ Module Subs
         '
         Dim I As Integer
         I = 1
-        Do Until I >= 200
+        Do Until I > 200
             CommandQueue(I).EntryInQueue = False
             CommandQueue(I).CommandToSend = ""
             CommandQueue(I).ParameterToSend = ""
@@ -1758,10 +1783,10 @@ Module Subs
             End While
 
             For I = 0 To S.Length - 1
-                If Asc(S(I)) > 50 Then
-                    J = J * 16 + (Asc((S(I))) - 65) + 10
+                If Asc(S(I)) > 49 Then
+                    Return False
                 Else
-                    J = J * 16 + (Asc((S(I))) - 48)
+                    J = J * 2 + (Asc((S(I))) - 48)
                 End If
             Next I
             RetVal = J
@@ -1839,7 +1864,7 @@ Module Subs
         Dim Q As Integer
 
         If ival = 0 Then
-            Return "0"
+            Return "0".PadLeft(Math.Max(Bytes, 1), "0"c)
         Else
             Try
                 While (ival <> 0)

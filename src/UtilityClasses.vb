@@ -77,6 +77,7 @@ Public Class GPSparamters
             If NMEAout Is Nothing = False Then NMEAout.Copy(inf.NMEAout)
             If GPSmodes Is Nothing = False Then GPSmodes.Copy(inf.GPSmodes)
             If NMEArate Is Nothing = False Then NMEArate.Copy(inf.NMEArate)
+            If NMEAmask Is Nothing = False Then NMEAmask.Copy(inf.NMEAmask)
             If TXrate Is Nothing = False Then TXrate.Copy(inf.TXrate)
             If IDLErate Is Nothing = False Then IDLErate.Copy(inf.IDLErate)
             If ProxTrigger Is Nothing = False Then ProxTrigger.Copy(inf.ProxTrigger)
@@ -212,6 +213,7 @@ Public Class TDMAparameters
     ''' </summary>
     Public Sub Copy(ByRef tdp As TDMAparameters)
         Try
+            If SlotTime Is Nothing = False Then SlotTime = tdp.SlotTime
             If EpochTime Is Nothing = False Then EpochTime = tdp.EpochTime
             If SlotQuantity Is Nothing = False Then SlotQuantity = tdp.SlotQuantity
             If SlotNumber Is Nothing = False Then SlotNumber = tdp.SlotNumber
