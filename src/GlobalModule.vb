@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Operation codes and shared values that the forms read through CurrentOperation and the
-''' Timer_Comm state machine (Manager.10.vb).
+''' Timer_Comm state machine (Manager.CommStateMachine.vb).
 ''' </summary>
 Module GlobalModule
 
@@ -14,8 +14,8 @@ Module GlobalModule
     End Enum
 
     ''' <summary>
-    ''' Bulk operations finished by the Select Case CurrentOperation in Manager.10.vb, in the
-    ''' order of Declarations.OperatorActions.
+    ''' Bulk operations finished by the Select Case CurrentOperation in Manager.CommStateMachine.vb,
+    ''' in the order of Declarations.OperatorActions.
     ''' </summary>
     Enum OPERATIONS
         NONE = 0
