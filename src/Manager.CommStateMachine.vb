@@ -281,7 +281,7 @@ Partial Public Class Manager
                 'Wait a little time to see if we get any data
                 'back. If so, process it.
                 '*********************************************
-                If MyCommPipe.MyCommMethod = CommunicationPipe.CommunicationMethod.COMport And ComTimer > 1.5 Then
+                If MyCommPipe.MyCommMethod = CommunicationPipe.CommunicationMethod.COMport And ComTimer > PPP_WAIT Then
                     '*************************************************************
                     ' Time after the +++ to go back into command mode.  If we do
                     ' not respond on the same line, we have some internal option
@@ -291,7 +291,7 @@ Partial Public Class Manager
                     '*************************************************************
                     ComState = csSTATE.FAILED_ENTERING
                 Else
-                    If ComTimer > 5 Then
+                    If ComTimer > PPPTCP_WAIT Then
                         ComState = csSTATE.FAILED_ENTERING
                     End If
                 End If
@@ -322,7 +322,7 @@ Partial Public Class Manager
                 'Wait a little time to see if we get any data
                 'back. If so, process it.
                 '*********************************************
-                If ComTimer > 0.5 Then
+                If ComTimer > PASS_WAIT Then
                     ComState = csSTATE.OK_PASSWORD_STATE
                 End If
 
@@ -367,7 +367,7 @@ Partial Public Class Manager
                 ' If the form is still open once ComTimer exceeds 30, the attempt fails and the
                 ' form is closed. Sending the password zeroes ComTimer first, so this check cannot
                 ' override a password that has just been sent.
-                If ComTimer > 30 Then
+                If ComTimer > MAX_PASS_WAIT Then
                     '*********************************************
                     'Wait 30 seconds. If no password is input
                     'just bail out.
@@ -380,7 +380,7 @@ Partial Public Class Manager
                 'Wait 2 seconds or return on "OK" to see if we
                 'got the password correct and move on.
                 '*********************************************
-                If ComTimer > 1.5 Then
+                If ComTimer > ENTERED_PASS_WAIT Then
                     ComState = csSTATE.FAILED_ENTERING
                 End If
                 If New_Commamd.Response = RadioResponses.GotOK Then
@@ -392,7 +392,7 @@ Partial Public Class Manager
                 'From here were we will go out and start to 
                 'work with the radio.
                 '*********************************************
-                If ComTimer > 0.5 Then
+                If ComTimer > PASS_WAIT Then
                     ComState = csSTATE.FAILED_ENTERING
                 End If
 
@@ -824,7 +824,7 @@ Partial Public Class Manager
                 ' We will sit in thie state until we get back a response from the 
                 ' radio or a time out.
                 '******************************************************************
-                If ComTimer > 1.5 Then
+                If ComTimer > COMAND_WAIT Then
                     ComState = csSTATE.NO_RESPONSE
                 End If
 
@@ -850,7 +850,7 @@ Partial Public Class Manager
                 ' be the OK just no answer or the PINGRVINGR.  This will cover both
                 ' cases.  Anything.
                 '******************************************************************
-                If ComTimer > 5 Then
+                If ComTimer > COMAND_WAIT_PING Then
                     ComState = csSTATE.NO_RESPONSE
                     If PingResult.Visible Then
                         PingResult.Text = "Can't Send"
