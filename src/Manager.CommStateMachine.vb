@@ -120,7 +120,7 @@ Partial Public Class Manager
                     MyCommPipe.Close()
                 End If
                 CommandModeTries = 0
-                CurrentOperation = 0
+                CurrentOperation = OPERATIONS.NONE
                 RetrieveGroup.Enabled = False
                 BandScopeButton.Enabled = False
 
@@ -148,7 +148,7 @@ Partial Public Class Manager
                 'pipe and socket pipe opens. 
                 '******************************************************
                 If MyCommPipe.Connected() Then
-                    If CurrentOperation = 4 Then
+                    If CurrentOperation = COperation.qSearchRadio Then
                         ComState = csSTATE.SEND_PLUSPLUSPLUS
                     Else
                         ComState = csSTATE.COMOPEN_BUT_OFFLINE
@@ -222,7 +222,7 @@ Partial Public Class Manager
                     ComState = csSTATE.IDLE
                 End If
 
-                If CurrentOperation = 5 Then
+                If CurrentOperation = OPERATIONS.DISCONNECTING Then
                     ComState = csSTATE.IDLE
                 End If
 
@@ -695,11 +695,11 @@ Partial Public Class Manager
                     ' CurrentOperation to 0, so the finish runs once. Case 5 instead goes to IDLE,
                     ' which clears it on the next call.
                     Select Case CurrentOperation
-                        Case 3
+                        Case OPERATIONS.RADIO_READ
                             '*********************************************
                             ' Finished with RadioRead
                             '*********************************************
-                            CurrentOperation = 0
+                            CurrentOperation = OPERATIONS.NONE
                             ProgressBar2.Value = 0
                             ProgressBar2.Enabled = False
                             ' A read counts as partly successful when Successful is false but more
@@ -749,11 +749,11 @@ Partial Public Class Manager
                             ClearUpdateChecks()
 
 
-                        Case 1
+                        Case OPERATIONS.RADIO_WRITE
                             '*********************************************
                             ' Finished with RadioWrite
                             '*********************************************
-                            CurrentOperation = 0
+                            CurrentOperation = OPERATIONS.NONE
                             ProgressBar2.Value = 0
                             ProgressBar2.Enabled = False
                             If Successful Then
@@ -770,7 +770,7 @@ Partial Public Class Manager
                             ComState = csSTATE.GOING_TO_IDLE
                             ' Write-and-offline differs from a plain write only in leaving through
                             ' GOING_TO_IDLE, which closes the pipe.
-                            CurrentOperation = 0
+                            CurrentOperation = OPERATIONS.NONE
                             ProgressBar2.Value = 0
                             ProgressBar2.Enabled = False
                             ProgressBar2.Maximum = 5
@@ -781,7 +781,7 @@ Partial Public Class Manager
                             End If
                             ClearUpdateChecks()
 
-                        Case 5
+                        Case OPERATIONS.DISCONNECTING
                             '******************************************************************
                             ' We just want to disconnect and do not want to talk to the radio.
                             '******************************************************************
@@ -790,13 +790,13 @@ Partial Public Class Manager
                             ProgressBar2.Value = 0
                             ProgressBar2.Enabled = False
                             ProgressBar2.Maximum = 5
-                        Case 4
+                        Case COperation.qSearchRadio
 
                             ' Operation 4, which WAITING_TO_CONNECT routed into the +++ sequence,
                             ' ends here. For a COM port, the data bits and baud rate of the open
                             ' port are copied into NumDataBits and Serial1BaudList, and any error
                             ' is ignored.
-                            CurrentOperation = 0
+                            CurrentOperation = OPERATIONS.NONE
 
                             StatusTextTop.Text = "Ready."
                             ClearUpdateChecks()
