@@ -238,7 +238,7 @@ Partial Public Class Manager
                         Case "ASCII"
                             MyCommPipe.Write(CommandQueue(1).ParameterToSend)
                         Case Else
-                            MyCommPipe.Write(CommandQueue(1).CommandToSend & " " & CommandQueue(1).ParameterToSend & Chr(13))
+                            MyCommPipe.Write(CommandQueue(1).CommandToSend & " " & CommandQueue(1).ParameterToSend & vbCr)
                     End Select
 
                     ' Only the head entry, CommandQueue(1), is sent per call. It is removed only
@@ -356,8 +356,8 @@ Partial Public Class Manager
 
                 If PassWordForm.Visible = False Then
                     ' The form no longer being visible is the signal that entry has finished.
-                    ' Whatever ThePassWord holds at that moment is written, followed by Chr(13).
-                    MyCommPipe.Write(ThePassWord & Chr(13))
+                    ' Whatever ThePassWord holds at that moment is written, followed by vbCr.
+                    MyCommPipe.Write(ThePassWord & vbCr)
                     ComState = csSTATE.SENDPASSWORD_STATE
                     ComTimer = 0
                     StatusTextTop.Text = "Sending Password."
@@ -452,7 +452,7 @@ Partial Public Class Manager
                     New_Commamd.CommandSent = CurrentRadio.ComPorts(0).IOmode.Command
                     ' The query is sent with WriteSlow rather than Write. GET_RADIO_INFO later
                     ' uses DoneWithSlowWrite to learn when slow output has finished.
-                    MyCommPipe.WriteSlow(CurrentRadio.ComPorts(0).IOmode.Command & Chr(13))
+                    MyCommPipe.WriteSlow(CurrentRadio.ComPorts(0).IOmode.Command & vbCr)
                     ComState = csSTATE.WAIT_FOR_IO_INFO
                 Else
                     ComState = csSTATE.GET_RADIO_INFO
@@ -480,7 +480,7 @@ Partial Public Class Manager
                         If IOvalue = 3 Then
                             TerminalWindow.WriteText(vbCrLf & "-- Automatically Disabling Echo! --" & vbCrLf)
                             CurrentRadio.ComPorts(0).Echo.SetBinaryOneValue(False)
-                            MyCommPipe.WriteSlow(CurrentRadio.ComPorts(0).Echo.Command & " " & CurrentRadio.ComPorts(0).Echo.Value & Chr(13))
+                            MyCommPipe.WriteSlow(CurrentRadio.ComPorts(0).Echo.Command & " " & CurrentRadio.ComPorts(0).Echo.Value & vbCr)
                             ComTimer = 0
                             New_Commamd.Response = RadioResponses.NothingYet
                             New_Commamd.TotalLines = 0
@@ -624,17 +624,17 @@ Partial Public Class Manager
                 '******************************************************************
                 ' If there is a command in the output queue then send it, but
                 ' if there was more than one commmand in sequence then do not
-                ' remove the existing enter (Chr(13) with "Remove Right").
+                ' remove the existing enter (vbCr with "Remove Right").
                 '******************************************************************
                 If CommandQueue(1).EntryInQueue Then
                     ' One queued command is sent per call, always as command, space, parameter and
-                    ' Chr(13); there is no "ASCII" special case here. CommandSent and
+                    ' vbCr; there is no "ASCII" special case here. CommandSent and
                     ' ParameterSent record what went out, and Response is reset to NothingYet so
                     ' the wait states react only to this command's reply.
                     AdvancedLabel.Text = "Busy."
                     ClearMyComData()
 
-                    MyCommPipe.Write(CommandQueue(1).CommandToSend & " " & CommandQueue(1).ParameterToSend & Chr(13))
+                    MyCommPipe.Write(CommandQueue(1).CommandToSend & " " & CommandQueue(1).ParameterToSend & vbCr)
                     New_Commamd.CommandSent = CommandQueue(1).CommandToSend
                     New_Commamd.ParameterSent = CommandQueue(1).ParameterToSend
                     New_Commamd.AbortOnErr = False

@@ -122,7 +122,7 @@ Partial Public Class Manager
     Private Sub Manager_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         If MyCommPipe.Connected And FactoryBox.Visible = True Then
             Select Case e.KeyChar
-                Case ChrW(27)
+                Case ChrW(Keys.Escape)
                     TerminalWindow.Clear()
                     MyTerminal.Clear()
                     e.Handled = True
@@ -548,7 +548,7 @@ Partial Public Class Manager
             Dim writeme As Char = e.KeyChar
             If MyCommPipe.Connected Then
                 Select Case e.KeyChar
-                    Case ChrW(27)
+                    Case ChrW(Keys.Escape)
                         ' Shift+Escape clears the terminal without sending anything, while a plain
                         ' Escape is sent; neither sets Handled, so the control also receives the
                         ' key.
@@ -559,7 +559,7 @@ Partial Public Class Manager
                         End If
                         lastESCtimer += 1
                         lastESC = Now
-                    Case ChrW(13)
+                    Case ChrW(Keys.Enter)
                         ' Enter resets the ComTimer count and the Escape counter before the
                         ' carriage return is sent.
                         ComTimer = 0

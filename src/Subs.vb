@@ -1614,7 +1614,7 @@ Module Subs
         '
         mytip.Active = True
         mytip.SetToolTip(F.StatusTextTop, ErrorLog)
-        mytip.SetToolTip(F.OB_OTABaudList, "Preferred Settings: " & Chr(13) & "Narrow Band: 4800 2L" & Chr(13) & "Wide Band: 9600 2L")
+        mytip.SetToolTip(F.OB_OTABaudList, "Preferred Settings: " & vbCr & "Narrow Band: 4800 2L" & vbCr & "Wide Band: 9600 2L")
         mytip.SetToolTip(F.SlotTimeBox, "All radios in your system should have the same SLOTTIME setting.")
         mytip.SetToolTip(F.BCLcheck, "Busy Channel Lock-Out stops the transmitter from keying on a busy channel.")
         mytip.SetToolTip(F.MyIDBox, "The ID of the radio you are configuring.")
