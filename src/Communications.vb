@@ -61,8 +61,8 @@ Public Module Communications
             End Try
         Next cc
         ' These texts equal the TCPCLIENT_TXT and TCPSERVER_TXT constants in Declarations.
-        LB.Items.Add("TCP Client")
-        LB.Items.Add("TCP Server")
+        LB.Items.Add(TCPCLIENT_TXT)
+        LB.Items.Add(TCPSERVER_TXT)
 
     End Sub
 

@@ -544,13 +544,13 @@ Partial Public Class Manager
 
         If MyCommPipe Is Nothing Then Exit Sub
 
-        If ComPortList.SelectedItem = "TCP Client" Then
+        If ComPortList.SelectedItem = TCPCLIENT_TXT Then
             MyCommPipe.SetCommMethod(CommunicationPipe.CommunicationMethod.TCPclient)
             TelnetMode()
             MyCommPipe.HostIP = HostIPaddress
             MyCommPipe.HostPort = CInt(TCPportNumBox.Value)
         Else
-            If ComPortList.SelectedItem = "TCP Server" Then
+            If ComPortList.SelectedItem = TCPSERVER_TXT Then
                 MyCommPipe.SetCommMethod(CommunicationPipe.CommunicationMethod.TCPserver)
                 TCPServerMode()
                 MyCommPipe.HostPort = CInt(TCPportNumBox.Value)

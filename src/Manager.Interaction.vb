@@ -322,8 +322,8 @@ Partial Public Class Manager
             L.Add("COM" + K.ToString)
         Next
 
-        L.Add("TCP Client")
-        L.Add("TCP Server")
+        L.Add(TCPCLIENT_TXT)
+        L.Add(TCPSERVER_TXT)
         ' A string sort, so "COM10" comes before "COM2", and both TCP entries follow the COM
         ' entries. With no serial ports, index 0 is "TCP Client".
         L.Sort()
