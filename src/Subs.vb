@@ -1177,7 +1177,7 @@ Module Subs
             Exit Sub
         End If
 
-        Do Until (Not (CommandQueue(I).EntryInQueue)) Or I >= 200
+        Do Until (Not (CommandQueue(I).EntryInQueue)) Or I >= maxQUEUE
             I = I + 1
         Loop
 
@@ -1198,7 +1198,7 @@ Module Subs
         '
         Dim I As Integer
         I = 1
-        Do Until I > 200
+        Do Until I > maxQUEUE
             CommandQueue(I).EntryInQueue = False
             CommandQueue(I).CommandToSend = ""
             CommandQueue(I).ParameterToSend = ""
@@ -1220,15 +1220,15 @@ Module Subs
         Dim I As Integer
         Dim LastWaiting As Integer
         I = 1
-        Do Until I >= 200
+        Do Until I >= maxQUEUE
             CommandQueue(I) = CommandQueue(I + 1)
             If CommandQueue(I).EntryInQueue Then LastWaiting = I
             I = I + 1
         Loop
-        CommandQueue(200).EntryInQueue = False
-        CommandQueue(200).CommandToSend = ""
-        CommandQueue(200).ParameterToSend = ""
-        CommandQueue(200).Status = RadioResponses.NothingYet
+        CommandQueue(maxQUEUE).EntryInQueue = False
+        CommandQueue(maxQUEUE).CommandToSend = ""
+        CommandQueue(maxQUEUE).ParameterToSend = ""
+        CommandQueue(maxQUEUE).Status = RadioResponses.NothingYet
         Manager.QueueSize.Text = Str(LastWaiting)
     End Sub
     ''' <summary>
@@ -1250,7 +1250,7 @@ Module Subs
         New_Commamd.GotRPR = False
         New_Commamd.Response = RadioResponses.NothingYet
         New_Commamd.GotPASSprompt = False
-        For I = 0 To 200
+        For I = 0 To maxCOMMANDLINES
             Lines(I) = ""
         Next
     End Sub
@@ -1268,7 +1268,7 @@ Module Subs
         Dim RepeatNum As Integer
 
         I = New_Commamd.TotalLines
-        If (I < 200) Then
+        If (I < maxCOMMANDLINES) Then
             For J = 1 To I
                 Lng = Len(Lines(J))
                 Lines(J) = UCase(Trim(Lines(J)))
@@ -1315,7 +1315,7 @@ Module Subs
         FromLine = -1
         ToLine = -1
         I = New_Commamd.TotalLines
-        If (I < 200) Then
+        If (I < maxCOMMANDLINES) Then
             For J = 1 To I
                 Lng = Len(Lines(J))
                 Lines(J) = UCase(Trim(Lines(J)))
@@ -1515,7 +1515,7 @@ Module Subs
         Dim CH As Frequency
 
         I = New_Commamd.TotalLines
-        If (I < 200) Then
+        If (I < maxCOMMANDLINES) Then
             For J = 1 To I
                 Lng = Len(Lines(J))
                 '   Get the CH number so we know which to update.
