@@ -33,7 +33,7 @@ Public Class Spectrum
   ''' Holds 51 entries, indices 0 to 50, so loops that run To MAX_SA_READINGS stay in range, and
   ''' NumberOfFreq (at most 50) uses only 0 to 49.
   ''' </summary>
-  Dim SAdisplay(50) As SAdata
+  Dim SAdisplay(MAX_SA_READINGS) As SAdata
 
   Dim Running As Boolean
   Dim CurrentReadingIndex As Integer

@@ -48,16 +48,16 @@ Public Class WMXform
     Private WMX_MFT_CMD_ACK As FrameFormatStruct
     Private WMX_MFT_WNC As FrameFormatStruct
     Private WMX_MFT_BMX As FrameFormatStruct
-    Dim WMX_RXstate As Integer = 0
+    Dim WMX_RXstate As Integer = WMXrxing.NO_CHARS_YET
 
-    Dim SourceID(12) As Byte
-    Dim DestinationID(12) As Byte
-    Dim GroupNum(3) As Byte
-    Dim SequenceNum(3) As Byte
+    Dim SourceID(MAX_ID_LEN) As Byte
+    Dim DestinationID(MAX_ID_LEN) As Byte
+    Dim GroupNum(MAX_GROUP_LEN) As Byte
+    Dim SequenceNum(MAX_SEQ_LEN) As Byte
     Dim TheIndex As Integer = 0
     Dim RXdataBytes(MAX_INPUT) As Byte
-    Dim TheChecksum(4) As Byte
-    Dim TheRSSI(4) As Byte
+    Dim TheChecksum(MAX_CKS_LEN) As Byte
+    Dim TheRSSI(MAX_RSSI_LEN) As Byte
     Dim RxControlByte As Byte
     Dim RxMessageTimer As Integer = 0
     Dim RxDataLength As Integer = 0
@@ -78,7 +78,7 @@ Public Class WMXform
         If C = 0 Then
             C = 0
         End If
-        If CharCount > MAX_INPUT Then WMX_RXstate = 12
+        If CharCount > MAX_INPUT Then WMX_RXstate = WMXrxing.FORMAT_ERROR
         If Visible Then
             BytesInText.Text = Str(CharCount)
             WMXcounttext.Text = RxMessageCount.ToString
@@ -100,7 +100,7 @@ Public Class WMXform
                 RxControlByte = C
                 TheIndex = 0
                 RxDataLength = 0
-                For i As Integer = 0 To 4
+                For i As Integer = 0 To MAX_RSSI_LEN
                     TheRSSI(i) = 0
                 Next
 
