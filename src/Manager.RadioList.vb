@@ -27,7 +27,7 @@ Partial Public Class Manager
                     While I < Me.TC_Interaction.TabCount
                         ' Both names are trimmed and upper-cased, so the terminal page is matched
                         ' regardless of case or padding.
-                        If Not (Me.TC_Interaction.TabPages.Item(I).Name.Trim.ToUpperInvariant = "TerminalTab".Trim.ToUpperInvariant) Then
+                        If Not (Me.TC_Interaction.TabPages.Item(I).Name.Trim.ToUpperInvariant = TAB_TerminalTab.ToUpperInvariant) Then
                             Me.HiddenTabs.Add(Me.TC_Interaction.TabPages.Item(I))
                             Me.TC_Interaction.TabPages.RemoveAt(I)
                         Else
@@ -74,7 +74,7 @@ Partial Public Class Manager
                         I += 1
                     End If
                 End While
-                Sub1.SelectThisTab(Me.TC_Interaction, "TP_Basic")
+                Sub1.SelectThisTab(Me.TC_Interaction, TAB_TP_Basic)
             Case Manager.viewMODES.EXPERT
                 Me.TC_Interaction.SelectedIndex = 1
                 Me.Product_InfoBox.Visible = True

@@ -377,7 +377,7 @@ Partial Public Class Manager
         ' The serial number is offered as the default file name.
         SaveDialog1.FileName = Trim(SerialBox.Text)
         SaveDialog1.AddExtension = True
-        SaveDialog1.DefaultExt = "rdax"
+        SaveDialog1.DefaultExt = FileExtenstion
         SaveDialog1.OverwritePrompt = True
         SaveDialog1.Title = "Save Radio Setup Information"
         SaveDialog1.Filter = "Radio config files (*.rdax)| *.rdax"

@@ -285,7 +285,7 @@ Partial Public Class Manager
         OpenFileDialog1.AddExtension = True
         ' Offers either setup file type, and starts in the last folder used or, when none is
         ' stored, in ManagerDataDir.
-        OpenFileDialog1.DefaultExt = "rdax"
+        OpenFileDialog1.DefaultExt = FileExtenstion
 
 
         OpenFileDialog1.Title = "Load Radio Setup Information"
@@ -354,7 +354,7 @@ Partial Public Class Manager
             UpdateRadioValues(rd)
             SaveFileDialog1.FileName = ModelNumBox.Text & " SN=" & Trim(SerialBox.Text)
             SaveFileDialog1.AddExtension = True
-            SaveFileDialog1.DefaultExt = "rdax"
+            SaveFileDialog1.DefaultExt = FileExtenstion
             SaveFileDialog1.OverwritePrompt = True
 
             SaveFileDialog1.Title = "Save Radio Setup Information"

@@ -18,7 +18,7 @@ Public Class SettingCompare
             openFileDialog = New OpenFileDialog
         End If
         openFileDialog.AddExtension = True
-        openFileDialog.DefaultExt = "rdax"
+        openFileDialog.DefaultExt = FileExtenstion
         openFileDialog.Title = "Load Radio Setup Information"
         openFileDialog.FileName = ""
         openFileDialog.Filter = "Radio Congif (RDAT,RDAX)|*.RDAT;*.RDAX| All Files (*.*)|*.*"
