@@ -370,19 +370,19 @@ Partial Public Class Manager
     ''' The Static locals keep their values between ticks; they exist once per method, not once per
     ''' call.
     ''' </summary>
-    Public Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_Comm.Tick
-        Static wireslag As Integer = 0
-        Static Call_Counter As Integer = 0
-        Static State As Integer = 0
+    Public Sub Timer_Comm_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer_Comm.Tick
+        Static TickCycle As Integer = 0
+        Static MachineMs As Integer = 0
+        Static BytesRead As Integer = 0
         Static mSprocc As Double = 0.0
-        Static LastBits As Date = Now
+        Static LastTickTime As Date = Now
         Dim ts As TimeSpan
         Dim msElapsed As Integer
 
         ' Measures the real time since the previous tick, which can be longer than the set
         ' interval when the UI thread is busy.
-        msElapsed = CInt((Now.Subtract(LastBits).TotalMilliseconds))
-        LastBits = Now
+        msElapsed = CInt((Now.Subtract(LastTickTime).TotalMilliseconds))
+        LastTickTime = Now
         ' Adds the nominal interval, not the time actually elapsed; with a 100 ms interval each
         ' tick adds 0.1 because "/" divides as floating point.
         ComTimer = ComTimer + Me.Timer_Comm.Interval / 1000
@@ -396,8 +396,8 @@ Partial Public Class Manager
 
         ' The state machine's return value drives the BERT display below, which only updates when
         ' it is greater than 1.
-        Call_Counter = RunCommStateMachine(State)
-        If Call_Counter > 50 Then
+        MachineMs = RunCommStateMachine(BytesRead)
+        If MachineMs > 50 Then
             msElapsed = msElapsed
         End If
 
@@ -411,21 +411,21 @@ Partial Public Class Manager
         WriteButton.Enabled = ClearUpdates.Enabled And MyCommPipe.Connected          ' Show  update button only if there are some text updates
 
         ' Counts 1, 2, 3, 4 and then back to 0, a cycle of five ticks.
-        wireslag = wireslag + 1
-        If wireslag > 4 Then
-            wireslag = 0
+        TickCycle = TickCycle + 1
+        If TickCycle > 4 Then
+            TickCycle = 0
         End If
 
         If MyBERT IsNot Nothing Then
-            If MyBERT.Visible And Call_Counter > 1 Then
-                ' Shown as "count(state)ratio"; for example, Call_Counter 12 with State 4 shows
+            If MyBERT.Visible And MachineMs > 1 Then
+                ' Shown as "ms(bytes)ratio"; for example, MachineMs 12 with BytesRead 4 shows
                 ' "12(4)3".
-                mSprocc = Call_Counter / State
-                MyBERT.LBL_mSprocc.Text = Call_Counter & "(" & State.ToString & ")" & mSprocc.ToString
+                mSprocc = MachineMs / BytesRead
+                MyBERT.LBL_mSprocc.Text = MachineMs & "(" & BytesRead.ToString & ")" & mSprocc.ToString
             End If
         End If
 
-        ts = Now.Subtract(LastBits)
+        ts = Now.Subtract(LastTickTime)
         If ts.TotalMilliseconds > 100 Then
             msElapsed = msElapsed
         End If
