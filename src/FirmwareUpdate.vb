@@ -266,7 +266,7 @@ Public Class FirmwareUpdate
     ''' Cancels on three levels: the state machine through CancelUpload, the transfer through
     ''' CancelTransfer, and Xmodem's own TransferTimer.
     ''' </summary>
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles StopButton.Click
+    Private Sub StopButton_Click(sender As System.Object, e As System.EventArgs) Handles StopButton.Click
         Try
             CancelUpload = True
             MyXmodem.CancelTransfer = True

@@ -252,10 +252,10 @@ Partial Public Class Manager
 
   End Sub
 
-  Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CH4button.Click
+  Private Sub CH4button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CH4button.Click
     TestChannel.Value = 4
   End Sub
-  Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ch5button.Click
+  Private Sub Ch5button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ch5button.Click
     TestChannel.Value = 5
   End Sub
 

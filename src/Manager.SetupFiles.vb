@@ -568,7 +568,7 @@ Partial Public Class Manager
     ''' Makes the WMX window once and shows the same instance on every later click; any error is
     ''' shown with its full text.
     ''' </summary>
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WMXMenuItem.Click
+    Private Sub WMXMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WMXMenuItem.Click
         Try
 
             If myWMXform Is Nothing Then myWMXform = New WMXform

@@ -453,7 +453,7 @@ Partial Public Class Manager
     ''' Toggles between starting and stopping a search for a radio, based on whether the comm state
     ''' is IDLE.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscoverButton.Click
+    Private Sub DiscoverButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscoverButton.Click
         Dim myreply As DialogResult
         Dim clickDone As Boolean = False
         Try

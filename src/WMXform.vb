@@ -1422,7 +1422,7 @@ Public Class WMXform
     End Sub
 
 
-    Private Sub CB_NoSeqNum_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CB_IncludeSeqNum.CheckedChanged
+    Private Sub CB_IncludeSeqNum_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CB_IncludeSeqNum.CheckedChanged
         UD_Seq.Enabled = CB_IncludeSeqNum.Checked
     End Sub
 

@@ -40,7 +40,7 @@ Public Class RadioHarness
         Pump(Function() ComState = csSTATE.IDLE)
     End Sub
 
-    ''' <summary>Discover over TCP: what Button3_Click starts for a COM port.</summary>
+    ''' <summary>Discover over TCP: what DiscoverButton_Click starts for a COM port.</summary>
     Public Function Discover() As Boolean
         CurrentOperation = COperation.qSearchRadio
         ComState = csSTATE.OPEN_CONNECTION
