@@ -18,10 +18,10 @@ Public Module Communications
     Public Sub LoadComPortBox(ByVal LB As ComboBox, ByVal MaxPortsToScan As Integer)
         Dim SerialDevice As SerialPort
         Dim cc As Integer
-        Dim radioname As String
+        Dim PortsFound As Integer
         Dim PortString As String
 
-        radioname = CStr(0)
+        PortsFound = 0
         LB.Items.Clear()              'clear the box of stuff
         SerialDevice = New IO.Ports.SerialPort
 
@@ -48,9 +48,9 @@ Public Module Communications
                 If SerialDevice.IsOpen = True Then         'found it!
 
                     LB.Items.Add(PortString)                       'put it into the combo box and display it
-                    LB.SelectedIndex = CInt(radioname)
+                    LB.SelectedIndex = PortsFound
                     LB.ValueMember = CStr(cc)
-                    radioname = CStr(CDbl(radioname) + 1)
+                    PortsFound = PortsFound + 1
                 End If
             Catch ex As System.Exception
             End Try
