@@ -68,7 +68,7 @@ Public Module Communications
 
     ''' <summary>
     ''' Hands each received byte to every open consumer, then to the line builder. The line builder
-    ''' fills Lines from index 1 and records the radio's reply in New_Commamd. A CR ends the current
+    ''' fills Lines from index 1 and records the radio's reply in CurrentCommand. A CR ends the current
     ''' line and classifies it; the next printable byte opens a new line, so LF and backspace are
     ''' simply dropped. Example: with TotalLines at 0, the bytes "AT\r\nOK\r\n" leave Lines(1)="AT",
     ''' Lines(2)="OK" and Response=GotOK.
@@ -105,7 +105,7 @@ Public Module Communications
                     If Manager.m_DartTestForm.Visible = True Then
                         Manager.m_DartTestForm.ProcessInput(valB)
                     End If
-                    New_Commamd.TotalBytes += 1                                'count them
+                    CurrentCommand.TotalBytes += 1                                'count them
                     If MySerialViewer.Visible = True Then
                        MySerialViewer.UpdateRXviewer(valC, valI)  'send this data to RX viewer 
                     End If
@@ -139,32 +139,32 @@ Public Module Communications
                     ' which lets "OK" be compared exactly.
                     Case 13                                   '<CR> new character
                         commandline &= valC                   '<LF> 10, move to new line in box
-                        If New_Commamd.TotalLines > 0 Then
-                            New_Commamd.GotEOL = True                  'this forces the current line forward to next line
-                            If Lines(New_Commamd.TotalLines) = "OK" Then
-                                New_Commamd.Response = RadioResponses.GotOK
+                        If CurrentCommand.TotalLines > 0 Then
+                            CurrentCommand.GotEOL = True                  'this forces the current line forward to next line
+                            If Lines(CurrentCommand.TotalLines) = "OK" Then
+                                CurrentCommand.Response = RadioResponses.GotOK
                             End If
                             ' Any line containing either text counts as a bootloader prompt and
                             ' also sets HearTheBootloader on the firmware updater when one exists.
-                            If Lines(New_Commamd.TotalLines).Contains("Bootload") Or Lines(New_Commamd.TotalLines).Contains("RVBL>") Then
-                                New_Commamd.Response = RadioResponses.GotBootloadPrompt
+                            If Lines(CurrentCommand.TotalLines).Contains("Bootload") Or Lines(CurrentCommand.TotalLines).Contains("RVBL>") Then
+                                CurrentCommand.Response = RadioResponses.GotBootloadPrompt
                                 If Manager.MyFirmwareUpdate Is Nothing = False Then
                                     Manager.MyFirmwareUpdate.HearTheBootloader = True
                                 End If
                             End If
 
-                            If Lines(New_Commamd.TotalLines) = "TIMEOUT" Then
-                                New_Commamd.Response = RadioResponses.GotTIMEOUT
+                            If Lines(CurrentCommand.TotalLines) = "TIMEOUT" Then
+                                CurrentCommand.Response = RadioResponses.GotTIMEOUT
 
                             End If
-                            If InStr(Lines(New_Commamd.TotalLines).ToUpper, "ERROR") > 0 Then
-                                New_Commamd.Response = RadioResponses.GotError
+                            If InStr(Lines(CurrentCommand.TotalLines).ToUpper, "ERROR") > 0 Then
+                                CurrentCommand.Response = RadioResponses.GotError
                             End If
 
-                            If InStr(Lines(New_Commamd.TotalLines).ToUpper, "</RPR>") > 0 Then
-                                New_Commamd.Response = RadioResponses.GotEndRPR
-                                New_Commamd.GotRPR = True
-                                New_Commamd.GotEOL = True
+                            If InStr(Lines(CurrentCommand.TotalLines).ToUpper, "</RPR>") > 0 Then
+                                CurrentCommand.Response = RadioResponses.GotEndRPR
+                                CurrentCommand.GotRPR = True
+                                CurrentCommand.GotEOL = True
 
                             End If
                         End If
@@ -174,13 +174,13 @@ Public Module Communications
                     ' the check below sets GotPASSprompt.
                     Case 58                       '":"
                         commandline &= valC             'this does not increment line #
-                        New_Commamd.GotEOL = False
-                        If Lines(New_Commamd.TotalLines).Length < 200 Then
-                            Lines(New_Commamd.TotalLines) = Lines(New_Commamd.TotalLines) & valC
-                            New_Commamd.InputBytes &= valC
+                        CurrentCommand.GotEOL = False
+                        If Lines(CurrentCommand.TotalLines).Length < 200 Then
+                            Lines(CurrentCommand.TotalLines) = Lines(CurrentCommand.TotalLines) & valC
+                            CurrentCommand.InputBytes &= valC
                         End If
-                        If InStr(Lines(New_Commamd.TotalLines).ToUpper, "password:".ToUpper) > 0 Then
-                            New_Commamd.GotPASSprompt = True
+                        If InStr(Lines(CurrentCommand.TotalLines).ToUpper, "password:".ToUpper) > 0 Then
+                            CurrentCommand.GotPASSprompt = True
 
                         End If
 
@@ -189,23 +189,23 @@ Public Module Communications
                     Case Is > 13               'anything else
 
                         commandline &= valC
-                        If New_Commamd.TotalLines = 0 Then                             'no lines yet
-                            New_Commamd.TotalLines = 1                                 'need to start
-                            Lines(New_Commamd.TotalLines) = ""               'initialize it
+                        If CurrentCommand.TotalLines = 0 Then                             'no lines yet
+                            CurrentCommand.TotalLines = 1                                 'need to start
+                            Lines(CurrentCommand.TotalLines) = ""               'initialize it
                         End If
                         ' Once TotalLines reaches the top index of Lines (200), no new line is
                         ' opened, and further text is appended to the last line.
-                        If New_Commamd.GotEOL And New_Commamd.TotalLines < Lines.GetUpperBound(0) Then            'if already got an <CR> / EOL character & not too many lines
-                            New_Commamd.TotalLines += 1                                'move to a NEW LINE
-                            Lines(New_Commamd.TotalLines) = ""             'initialize a new sub-string
+                        If CurrentCommand.GotEOL And CurrentCommand.TotalLines < Lines.GetUpperBound(0) Then            'if already got an <CR> / EOL character & not too many lines
+                            CurrentCommand.TotalLines += 1                                'move to a NEW LINE
+                            Lines(CurrentCommand.TotalLines) = ""             'initialize a new sub-string
                         End If
                         ' A line holds at most 200 characters; extra characters are dropped from
                         ' both the line and InputBytes.
-                        If Lines(New_Commamd.TotalLines).Length < 200 Then
-                            Lines(New_Commamd.TotalLines) = Lines(New_Commamd.TotalLines) & valC        'chacters < do not increment lines # or move down in window          
-                            New_Commamd.InputBytes &= valC
+                        If Lines(CurrentCommand.TotalLines).Length < 200 Then
+                            Lines(CurrentCommand.TotalLines) = Lines(CurrentCommand.TotalLines) & valC        'chacters < do not increment lines # or move down in window          
+                            CurrentCommand.InputBytes &= valC
                         End If
-                        New_Commamd.GotEOL = False
+                        CurrentCommand.GotEOL = False
                     Case 10
 
                     Case 8

@@ -131,10 +131,10 @@ Module Declarations
     Friend LogFilePath As String
 
     ''' <summary>
-    ''' New_Commamd is a structure, so ProcessNewData updates this shared field in place. Copying it
+    ''' CurrentCommand is a structure, so ProcessNewData updates this shared field in place. Copying it
     ''' to a local variable gives a snapshot that later bytes do not change.
     ''' </summary>
-    Friend New_Commamd As CommandRadio
+    Friend CurrentCommand As CommandRadio
 
     ''' <summary>
     ''' State for the line builder in ProcessNewData. TotalLines is the index in Lines now being

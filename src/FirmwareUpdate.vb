@@ -451,14 +451,14 @@ Public Class FirmwareUpdate
                                 BootloaderState = BootStates.PUTINCOMMANDMODE
                                 ConfigureCommSettings(False)
                             End If
-                            If New_Commamd.Response = RadioResponses.GotBootloadPrompt Or HearTheBootloader Then
+                            If CurrentCommand.Response = RadioResponses.GotBootloadPrompt Or HearTheBootloader Then
                                 BootloaderState = BootStates.HEARDBOOTLOADER
                                 Manager.MyCommPipe.Write(vbCrLf)
                             End If
                             ' This test runs last, so an OK response overrides the earlier
                             ' transitions in the same tick and returns the machine to command mode
                             ' at operational settings.
-                            If New_Commamd.Response = RadioResponses.GotOK Then
+                            If CurrentCommand.Response = RadioResponses.GotOK Then
                                 BootloaderState = BootStates.PUTINCOMMANDMODE
                                 ConfigureCommSettings(False)
                             End If
@@ -492,7 +492,7 @@ Public Class FirmwareUpdate
                         Case BOOTLOADERS.BOOT_2012
                             ' Moves on after an OK or after 1.5 s, whichever comes first, so a
                             ' radio that does not answer is still sent the reset.
-                            If (New_Commamd.Response = RadioResponses.GotOK) Or (Now.Subtract(commandtimer).TotalMilliseconds > 1500.0) Then
+                            If (CurrentCommand.Response = RadioResponses.GotOK) Or (Now.Subtract(commandtimer).TotalMilliseconds > 1500.0) Then
                                 ClearMyComData()
                                 BootloaderState = BootStates.RESETRADIO
                             End If

@@ -18,7 +18,7 @@ Partial Public Class Manager
     ''' Runs one step of the connection state machine per call, chosen by ComState. It then
     ''' refreshes the controls that depend on ConnectedInCommandMode and on the pipe, and finally
     ''' drains any bytes waiting on MyCommPipe into Communications.ProcessNewData. Incoming data is
-    ''' read only after the state Select has run, so whatever that data changes in New_Commamd is
+    ''' read only after the state Select has run, so whatever that data changes in CurrentCommand is
     ''' seen by the states on the next call. NewByteCount returns the number of bytes read in this
     ''' call, or 0 when none arrived. The return value is the whole milliseconds spent since
     ''' TimeAtStart was set at entry.
@@ -58,7 +58,7 @@ Partial Public Class Manager
         ' closed, reports 0 bytes.
         NewByteCount = 0
         ' Each Case either stays put, waiting for ComTimer to pass a limit or for
-        ' New_Commamd.Response to change, or assigns a new ComState that is acted on by the next
+        ' CurrentCommand.Response to change, or assigns a new ComState that is acted on by the next
         ' call. The usual discovery path runs OPEN_CONNECTION, WAITING_TO_CONNECT,
         ' SEND_PLUSPLUSPLUS, WAIT4COMMAND_MODE and WAIT4PASSWORDPROMPT, optionally
         ' GET_PASS_FROM_USER and SENDPASSWORD_STATE, then OK_PASSWORD_STATE, SENSE_IO,
@@ -269,7 +269,7 @@ Partial Public Class Manager
 
                     ' Recording "+++" as the command sent lets the reply be matched to it.
                     ' ComTimer is zeroed so the wait that follows counts from this write.
-                    New_Commamd.CommandSent = "+++"
+                    CurrentCommand.CommandSent = "+++"
                     ComState = csSTATE.WAIT4COMMAND_MODE
                     ComTimer = 0
                 Else
@@ -300,7 +300,7 @@ Partial Public Class Manager
                 ' goes on to look for a password prompt; otherwise it moves on only once ComTimer
                 ' exceeds 1.5. An exception during processing is swallowed and leaves the state
                 ' unchanged.
-                If New_Commamd.Response = RadioResponses.GotOK Then
+                If CurrentCommand.Response = RadioResponses.GotOK Then
                     Try
                         ProcessRadioReponses()
                         If Not CurrentRadio Is Nothing Then
@@ -310,7 +310,7 @@ Partial Public Class Manager
                                 ComState = csSTATE.WAIT4PASSWORDPROMPT
                             End If
                         End If
-                        If ComState = csSTATE.WAIT4PASSWORDPROMPT OrElse New_Commamd.Response <> RadioResponses.GotOK Then ComTimer = 0
+                        If ComState = csSTATE.WAIT4PASSWORDPROMPT OrElse CurrentCommand.Response <> RadioResponses.GotOK Then ComTimer = 0
                     Catch ex As Exception
 
                     End Try
@@ -326,7 +326,7 @@ Partial Public Class Manager
                     ComState = csSTATE.OK_PASSWORD_STATE
                 End If
 
-                If New_Commamd.GotPASSprompt Then
+                If CurrentCommand.GotPASSprompt Then
 
                     Try
                         ClearMyComData()
@@ -383,7 +383,7 @@ Partial Public Class Manager
                 If ComTimer > ENTERED_PASS_WAIT Then
                     ComState = csSTATE.FAILED_ENTERING
                 End If
-                If New_Commamd.Response = RadioResponses.GotOK Then
+                If CurrentCommand.Response = RadioResponses.GotOK Then
                     ComState = csSTATE.OK_PASSWORD_STATE
                 End If
             Case csSTATE.OK_PASSWORD_STATE
@@ -401,7 +401,7 @@ Partial Public Class Manager
                 'returned by the radio in its OK, then continue
                 'with this code.
                 '*********************************************
-                If New_Commamd.Response = RadioResponses.GotOK Then
+                If CurrentCommand.Response = RadioResponses.GotOK Then
 
                     Try
                         '*********************************************
@@ -447,9 +447,9 @@ Partial Public Class Manager
                     '******************************************************************
 
                     ComTimer = 0
-                    New_Commamd.Response = RadioResponses.NothingYet
-                    New_Commamd.TotalLines = 0
-                    New_Commamd.CommandSent = CurrentRadio.ComPorts(0).IOmode.Command
+                    CurrentCommand.Response = RadioResponses.NothingYet
+                    CurrentCommand.TotalLines = 0
+                    CurrentCommand.CommandSent = CurrentRadio.ComPorts(0).IOmode.Command
                     ' The query is sent with WriteSlow rather than Write. GET_RADIO_INFO later
                     ' uses DoneWithSlowWrite to learn when slow output has finished.
                     MyCommPipe.WriteSlow(CurrentRadio.ComPorts(0).IOmode.Command & vbCr)
@@ -466,14 +466,14 @@ Partial Public Class Manager
                 End If
                 ' Both an OK and at least two received lines are required before the reply is
                 ' read.
-                If New_Commamd.Response = RadioResponses.GotOK And New_Commamd.TotalLines > 1 Then
+                If CurrentCommand.Response = RadioResponses.GotOK And CurrentCommand.TotalLines > 1 Then
                     ProcessRadioReponses()
                     'New AT command response came in
                     Dim IOvalue As Integer = 0
                     ' The value is parsed from Lines(TotalLines - 1), so with TotalLines = 3 it
                     ' reads Lines(2). A reply that is not an integer sends the machine on to
                     ' GET_RADIO_INFO.
-                    If Integer.TryParse(Lines(New_Commamd.TotalLines - 1), IOvalue) Then
+                    If Integer.TryParse(Lines(CurrentCommand.TotalLines - 1), IOvalue) Then
                         ' A value of 3 switches echo off. The Echo setting is set false, its
                         ' command and value are written slowly, and the response tracking is reset
                         ' before moving on.
@@ -482,8 +482,8 @@ Partial Public Class Manager
                             CurrentRadio.ComPorts(0).Echo.SetBinaryOneValue(False)
                             MyCommPipe.WriteSlow(CurrentRadio.ComPorts(0).Echo.Command & " " & CurrentRadio.ComPorts(0).Echo.Value & vbCr)
                             ComTimer = 0
-                            New_Commamd.Response = RadioResponses.NothingYet
-                            New_Commamd.TotalLines = 0
+                            CurrentCommand.Response = RadioResponses.NothingYet
+                            CurrentCommand.TotalLines = 0
                             ComState = csSTATE.GET_RADIO_INFO
                         Else
                             '-----------------------------------------------------
@@ -635,10 +635,10 @@ Partial Public Class Manager
                     ClearMyComData()
 
                     MyCommPipe.Write(CommandQueue(1).CommandToSend & " " & CommandQueue(1).ParameterToSend & vbCr)
-                    New_Commamd.CommandSent = CommandQueue(1).CommandToSend
-                    New_Commamd.ParameterSent = CommandQueue(1).ParameterToSend
-                    New_Commamd.AbortOnErr = False
-                    New_Commamd.Response = RadioResponses.NothingYet
+                    CurrentCommand.CommandSent = CommandQueue(1).CommandToSend
+                    CurrentCommand.ParameterSent = CommandQueue(1).ParameterToSend
+                    CurrentCommand.AbortOnErr = False
+                    CurrentCommand.Response = RadioResponses.NothingYet
                     StatusTextTop.Text = "Please Wait..."
                     ' The next state is chosen from CommandQueue(1) before RemovedFromQueue drops
                     ' it. "EXIT" goes to IDLE without awaiting a reply, "PING" goes to
@@ -828,13 +828,13 @@ Partial Public Class Manager
                     ComState = csSTATE.NO_RESPONSE
                 End If
 
-                If New_Commamd.Response = RadioResponses.GotOK Then
+                If CurrentCommand.Response = RadioResponses.GotOK Then
                     ComState = csSTATE.VALID_RESPONSE
                 End If
-                If New_Commamd.Response = RadioResponses.GotEndRPR Then
+                If CurrentCommand.Response = RadioResponses.GotEndRPR Then
                     ComState = csSTATE.VALID_RESPONSE
                 End If
-                If New_Commamd.Response = RadioResponses.GotError Then
+                If CurrentCommand.Response = RadioResponses.GotError Then
                     ComState = csSTATE.INVALID_RESPONSE
                 End If
                 If ConnectedInCommandMode = False Then
@@ -856,20 +856,20 @@ Partial Public Class Manager
                         PingResult.Text = "Can't Send"
                     End If
                 End If
-                If New_Commamd.Response = RadioResponses.GotTIMEOUT Then
+                If CurrentCommand.Response = RadioResponses.GotTIMEOUT Then
                     PingTimeOut = True
                     ComState = csSTATE.VALID_RESPONSE
                     If PingResult.Visible Then
                         PingResult.Text = "Timed Out. No Response."
                     End If
                 End If
-                If New_Commamd.Response = RadioResponses.GotEndRPR Then
+                If CurrentCommand.Response = RadioResponses.GotEndRPR Then
                     ComState = csSTATE.VALID_RESPONSE
                 End If
-                If New_Commamd.Response = RadioResponses.GotOK Then
+                If CurrentCommand.Response = RadioResponses.GotOK Then
                     ComState = csSTATE.VALID_RESPONSE
                 End If
-                If New_Commamd.Response = RadioResponses.GotError Then
+                If CurrentCommand.Response = RadioResponses.GotError Then
                     ComState = csSTATE.INVALID_RESPONSE
                 End If
                 If ConnectedInCommandMode = False Then
@@ -896,12 +896,12 @@ Partial Public Class Manager
                 ' when ProcessRadioErrors returns False.
                 CommandErrorCount = CommandErrorCount + 1
                 'get the error status
-                ErrorLog = ErrorLog & vbCr & "Invalid Command: " & New_Commamd.CommandSent & vbCr & "Reply: " & New_Commamd.Response
+                ErrorLog = ErrorLog & vbCr & "Invalid Command: " & CurrentCommand.CommandSent & vbCr & "Reply: " & CurrentCommand.Response
                 ' Normally the machine returns to READY4COMMAND for the next queued command. A
                 ' lost command mode, or a reply to "ATSV", ends the session through GOING_TO_IDLE;
                 ' NO_RESPONSE and VALID_RESPONSE apply the same rule.
                 ComState = csSTATE.READY4COMMAND
-                If ConnectedInCommandMode = False Or New_Commamd.CommandSent = "ATSV" Then
+                If ConnectedInCommandMode = False Or CurrentCommand.CommandSent = "ATSV" Then
                     ComState = csSTATE.GOING_TO_IDLE
                 End If
             Case csSTATE.NO_RESPONSE
@@ -913,10 +913,10 @@ Partial Public Class Manager
                 ' A missing reply always clears Successful and is logged with the command name,
                 ' after which the queue continues.
                 RadioStatus.Text = "Radio: ?"
-                StatusTextTop.Text = "Error. No response to:" & New_Commamd.CommandSent
-                ErrorLog = ErrorLog & vbCr & "No Response to command: " & New_Commamd.CommandSent & vbCr & "Reply: " & New_Commamd.Response
+                StatusTextTop.Text = "Error. No response to:" & CurrentCommand.CommandSent
+                ErrorLog = ErrorLog & vbCr & "No Response to command: " & CurrentCommand.CommandSent & vbCr & "Reply: " & CurrentCommand.Response
                 ComState = csSTATE.READY4COMMAND
-                If ConnectedInCommandMode = False Or New_Commamd.CommandSent = "ATSV" Then
+                If ConnectedInCommandMode = False Or CurrentCommand.CommandSent = "ATSV" Then
                     ComState = csSTATE.GOING_TO_IDLE
                 End If
             Case csSTATE.VALID_RESPONSE
@@ -929,7 +929,7 @@ Partial Public Class Manager
                 ' READY4COMMAND queues.
                 ComState = csSTATE.READY4COMMAND
                 ComTimer = 0
-                If ConnectedInCommandMode = False Or New_Commamd.CommandSent = "ATSV" Then
+                If ConnectedInCommandMode = False Or CurrentCommand.CommandSent = "ATSV" Then
                     ComState = csSTATE.GOING_TO_IDLE
                 End If
                 ' ClearMyComData runs only after ProcessRadioReponses has handled the reply.

@@ -306,7 +306,7 @@ Partial Public Class Manager
                 ' A one-line reply carries the table number as its first character, so "2 0 5 10"
                 ' sends table 2 the text "0 5 10". Multi-line or empty replies go to
                 ' ParseRepeaterTable instead.
-                If lenparm > 0 And (New_Commamd.TotalLines < 2) Then
+                If lenparm > 0 And (CurrentCommand.TotalLines < 2) Then
                     ParmS = Trim(Microsoft.VisualBasic.Right(ParmS, Len(ParmS) - 1))
                     ParseRepeaterEntry(prevTabID, ParmS)
                 Else

@@ -8,13 +8,13 @@ Partial Public Class Manager
 #Region "Command Response Callbacks"
 
     ''' <summary>
-    ''' Handles the reply to the last command sent, using the tracked command in New_Commamd and the
+    ''' Handles the reply to the last command sent, using the tracked command in CurrentCommand and the
     ''' reply lines in Lines, then passes the command and its last reply line on to ProcessACommand.
     ''' </summary>
     Sub ProcessRadioReponses()
         Dim intL As Integer = 0
-        Dim strCMD As String = UCase(New_Commamd.CommandSent)
-        Dim intlines As Integer = New_Commamd.TotalLines
+        Dim strCMD As String = UCase(CurrentCommand.CommandSent)
+        Dim intlines As Integer = CurrentCommand.TotalLines
         Dim strParamResponse As String
         Dim boolHasParam As Boolean
         Dim strMODEL As String
@@ -52,7 +52,7 @@ Partial Public Class Manager
                 strMODEL = ""
                 ' Scans the reply lines in order and stops at the first one from which FindAmodel
                 ' returns a non-empty model string.
-                Do While intL < New_Commamd.TotalLines And strMODEL.Count = 0
+                Do While intL < CurrentCommand.TotalLines And strMODEL.Count = 0
                     strMODEL = FindAmodel(Lines(intL))
                     intL += 1
                 Loop
@@ -63,7 +63,7 @@ Partial Public Class Manager
                 ModelNumBox.SelectedIndex = ModelNumBox.FindStringExact(strMODEL)
             Case "+++"
                 strMODEL = ""
-                Do While intL < New_Commamd.TotalLines And strMODEL.Count = 0
+                Do While intL < CurrentCommand.TotalLines And strMODEL.Count = 0
                     strMODEL = FindAmodel(Lines(intL))
                     intL += 1
                 Loop
@@ -79,9 +79,9 @@ Partial Public Class Manager
                         ModelNumBox.SelectedIndex = 0
                         MyCommPipe.Write("MODEL" & vbCr)
 
-                        New_Commamd = Nothing
-                        New_Commamd.CommandSent = "MODEL"
-                        New_Commamd.Response = RadioResponses.NothingYet
+                        CurrentCommand = Nothing
+                        CurrentCommand.CommandSent = "MODEL"
+                        CurrentCommand.Response = RadioResponses.NothingYet
 
                     Else
                         MyAppSettings.AdvView = viewMODES.RadioRead
@@ -104,7 +104,7 @@ Partial Public Class Manager
         End Select
         ' A reply is held back only when a parameter was sent and no RPR has been received;
         ' otherwise it goes to ProcessACommand and any errors are ignored.
-        If (Len(New_Commamd.ParameterSent) > 0) And (Not New_Commamd.GotRPR) Then
+        If (Len(CurrentCommand.ParameterSent) > 0) And (Not CurrentCommand.GotRPR) Then
             boolHasParam = False
         Else
             Try

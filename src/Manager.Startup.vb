@@ -604,8 +604,8 @@ Partial Public Class Manager
     ''' </summary>
     Public Function ProcessRadioErrors() As Boolean
 
-        Dim CmdSentToRadio As String = UCase(New_Commamd.CommandSent)
-        Dim linecount As Integer = New_Commamd.TotalLines             'How many lines returned
+        Dim CmdSentToRadio As String = UCase(CurrentCommand.CommandSent)
+        Dim linecount As Integer = CurrentCommand.TotalLines             'How many lines returned
         Dim strReturnedLine3 As String
         ' With three returned lines this reads Lines(2); with one line or none it stays empty.
         If linecount > 1 Then strReturnedLine3 = Lines(linecount - 1) Else strReturnedLine3 = ""

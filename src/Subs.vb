@@ -4,7 +4,7 @@
 ''' PutInCommandQueue overloads, which filter each setting by expert view and by MinVersion through
 ''' VersionIsAtLeast before the string overload stores command and parameter in the first free slot
 ''' from 1 to 200; RemovedFromQueue then shifts the queue up by one, dropping slot 1. Replies sit in
-''' the shared Lines array with their count in New_Commamd.TotalLines, which ClearMyComData resets
+''' the shared Lines array with their count in CurrentCommand.TotalLines, which ClearMyComData resets
 ''' and ParseRepeaterTable, ParseRPRresponse and ParseFrequencies read from index 1. The Initialize
 ''' and Set helpers attach each control to its setting, enable it only when the firmware shown in
 ''' VersionBox is new enough, and show it only when the setting is not expert-only or the form is in
@@ -1241,15 +1241,15 @@ Module Subs
         'command is sent.
         '
         Dim I As Integer
-        New_Commamd.InputBytes = ""
-        New_Commamd.TotalLines = 0
-        New_Commamd.TotalBytes = 0
-        New_Commamd.CommandSent = ""
-        New_Commamd.AbortOnErr = False
-        New_Commamd.GotEOL = False
-        New_Commamd.GotRPR = False
-        New_Commamd.Response = RadioResponses.NothingYet
-        New_Commamd.GotPASSprompt = False
+        CurrentCommand.InputBytes = ""
+        CurrentCommand.TotalLines = 0
+        CurrentCommand.TotalBytes = 0
+        CurrentCommand.CommandSent = ""
+        CurrentCommand.AbortOnErr = False
+        CurrentCommand.GotEOL = False
+        CurrentCommand.GotRPR = False
+        CurrentCommand.Response = RadioResponses.NothingYet
+        CurrentCommand.GotPASSprompt = False
         For I = 0 To maxCOMMANDLINES
             Lines(I) = ""
         Next
@@ -1267,7 +1267,7 @@ Module Subs
         Dim Q As String
         Dim RepeatNum As Integer
 
-        I = New_Commamd.TotalLines
+        I = CurrentCommand.TotalLines
         If (I < maxCOMMANDLINES) Then
             For J = 1 To I
                 Lng = Len(Lines(J))
@@ -1314,7 +1314,7 @@ Module Subs
         Dim ToLine As Integer
         FromLine = -1
         ToLine = -1
-        I = New_Commamd.TotalLines
+        I = CurrentCommand.TotalLines
         If (I < maxCOMMANDLINES) Then
             For J = 1 To I
                 Lng = Len(Lines(J))
@@ -1514,7 +1514,7 @@ Module Subs
         Dim CHnum As Integer
         Dim CH As Frequency
 
-        I = New_Commamd.TotalLines
+        I = CurrentCommand.TotalLines
         If (I < maxCOMMANDLINES) Then
             For J = 1 To I
                 Lng = Len(Lines(J))

@@ -8,8 +8,8 @@ Public Class CommandRulesTests
     Private Shared Sub Reply(form As Manager, cmd As String, received As String)
         ClearMyComData()
         Communications.ProcessNewData(System.Text.Encoding.ASCII.GetBytes(received.Replace("|", vbCrLf)))
-        New_Commamd.CommandSent = cmd
-        New_Commamd.ParameterSent = ""
+        CurrentCommand.CommandSent = cmd
+        CurrentCommand.ParameterSent = ""
         form.ProcessRadioReponses()
     End Sub
 
