@@ -577,9 +577,9 @@ Public Class CommunicationPipe
     ''' or the SOCKET
     '''  </summary>
     Function GetComDataStream(ByRef Count As Integer) As Byte()
-        ' When the serial port is missing or closed, the NullRow returned here has two zero bytes
+        ' When the serial port is missing or closed, the SerialBytes returned here has two zero bytes
         ' and Count is 0. Callers must trust Count, not the array length.
-        Dim NullRow(1) As Byte
+        Dim SerialBytes(1) As Byte
         Dim tempRow(-1) As Byte
         Dim SizeToUse As Integer
         Static Base As Date = Now
@@ -589,25 +589,25 @@ Public Class CommunicationPipe
         sz = Now.Subtract(Base).TotalMilliseconds
         Base = Now
         Count = 0
-        NullRow(0) = 0
+        SerialBytes(0) = 0
         Try
             Select Case MyCommMethod
                 Case CommunicationMethod.COMport
                     Try
-                        If Me.RS232Port Is Nothing Then Return NullRow
-                        If Me.RS232Port.IsOpen = False Then Return NullRow
+                        If Me.RS232Port Is Nothing Then Return SerialBytes
+                        If Me.RS232Port.IsOpen = False Then Return SerialBytes
                         Dim xC As Integer
                         While (RS232Port.BytesToRead > 0)
                             ' ReDim Preserve with Count as the upper bound sizes the array to
                             ' exactly Count+1 elements. For example, three waiting bytes grow it
                             ' to lengths 1, 2 and 3, and the call ends with Count = 3. The loop
                             ' drains everything available, one byte at a time.
-                            ReDim Preserve NullRow(Count)
+                            ReDim Preserve SerialBytes(Count)
                             xC = RS232Port.BytesToRead
-                            NullRow(Count) = RS232Port.ReadByte
-                            If NullRow(Count) = Nothing Then
+                            SerialBytes(Count) = RS232Port.ReadByte
+                            If SerialBytes(Count) = Nothing Then
                                 Count = Count
-                                xC = NullRow.Length
+                                xC = SerialBytes.Length
                             End If
                             Count += 1
 
@@ -621,7 +621,7 @@ Public Class CommunicationPipe
 
                     ' Any bytes read before an exception are still returned, with Count matching
                     ' the bytes kept.
-                    Return NullRow
+                    Return SerialBytes
                 Case CommunicationMethod.TCPclient
                     If MyTelnetClient IsNot Nothing Then
                         ' Read fills tempRow and returns a length. Only a positive length is

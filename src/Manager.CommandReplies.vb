@@ -142,14 +142,14 @@ Partial Public Class Manager
                 End If
 
             Case "PING"
-                Dim mSignal As Int32 = 0
+                Dim FromUnit As Int32 = 0
                 Dim SignalString As String = ""
                 ' The reply text is not used here. The sender number and signal level shown come
                 ' from the two values handed to ParseRPRresponse.
-                ParseRPRresponse(mSignal, SignalString)
+                ParseRPRresponse(FromUnit, SignalString)
 
                 PingResult.Visible = True
-                PingResult.Text = "OK. From " & mSignal.ToString & " (" & SignalString & "dBm)"
+                PingResult.Text = "OK. From " & FromUnit.ToString & " (" & SignalString & "dBm)"
 
             Case "ATSL"
                 If lenparm > 0 Then

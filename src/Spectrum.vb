@@ -132,8 +132,8 @@ Public Class Spectrum
     Dim P2p As Integer
     Dim YLines As Integer
     Dim XplotInitial As Integer
-    Dim Paintbrush As Pen = New Pen(Color.Blue, 5)
-    Dim whitePen As Pen = New Pen(Color.Yellow, 1)
+    Dim BarPen As Pen = New Pen(Color.Blue, 5)
+    Dim GridPen As Pen = New Pen(Color.Yellow, 1)
     Dim MaxPen As Pen = New Pen(Color.Red, 2)
     Dim MarkPen As Pen = New Pen(Color.Black, 3)
     Dim Drawpad As Graphics = e.Graphics
@@ -147,11 +147,11 @@ Public Class Spectrum
 
     Select Case NumberOfFreq.Value
       Case Is < 4
-        Paintbrush.Width = 10
+        BarPen.Width = 10
       Case Is < 20
-        Paintbrush.Width = 6
+        BarPen.Width = 6
       Case Else
-        Paintbrush.Width = 4
+        BarPen.Width = 4
 
     End Select
     DivAmplitude = MaxAmplitued - MinAmplitude
@@ -172,7 +172,7 @@ Public Class Spectrum
 
       P2.Y = P2.Y + YLines
       P1.Y = P2.Y
-      Drawpad.DrawLine(whitePen, P1, P2)
+      Drawpad.DrawLine(GridPen, P1, P2)
     End While
     P1.Y = 0
     P2.Y = Display.Height
@@ -181,7 +181,7 @@ Public Class Spectrum
 
       P2.X = P2.X + XplotInitial
       P1.X = P2.X
-      Drawpad.DrawLine(whitePen, P1, P2)
+      Drawpad.DrawLine(GridPen, P1, P2)
     End While
 
     For Xaxis = 0 To NumberOfFreq.Value - 1
@@ -209,7 +209,7 @@ Public Class Spectrum
       ' Maps level to Y linearly: MinAmplitude (-130) lands on the bottom edge, MaxAmplitued (-50)
       ' on the top edge, and -90 at half height.
       P2.Y = Display.Height + ((Display.Height * (MinAmplitude - SAdisplay(Xaxis).LastRead)) / DivAmplitude)
-      Drawpad.DrawLine(Paintbrush, P1, P2)
+      Drawpad.DrawLine(BarPen, P1, P2)
       ' Saved so Display_MouseClick can find the bar nearest a click.
       SAdisplay(Xaxis).Xposition = P2.X
 
@@ -280,8 +280,8 @@ Public Class Spectrum
       KHZperFreq.Text = Format((Span.Value / NumberOfFreq.Value), "##0.#") + "kHz per freq."
     End If
 
-    Paintbrush.Dispose()
-    whitePen.Dispose()
+    BarPen.Dispose()
+    GridPen.Dispose()
     MaxPen.Dispose()
     MarkPen.Dispose()
   End Sub
