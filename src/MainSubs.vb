@@ -17,9 +17,9 @@ Module MainSubs
         ' Returns the first MyRadios entry whose upper-cased, trimmed model number equals the
         ' input treated the same way, so " abc " finds "ABC".
         Try
-            For Each display In MyRadios
-                If display.ModelNumber.Value.ToUpper.Trim = modl.ToUpper.Trim Then
-                    Return display
+            For Each radio In MyRadios
+                If radio.ModelNumber.Value.ToUpper.Trim = modl.ToUpper.Trim Then
+                    Return radio
                 End If
             Next
         Catch ex As Exception

@@ -22,13 +22,13 @@ Module SubsModels
         ' which may also match as a substring.
         Try
             'first check for exact mach
-            For Each display In MyRadios
+            For Each radio In MyRadios
                 ' Entries without a ModelNumber are skipped in both passes.
-                If display.ModelNumber IsNot Nothing Then
-                    If display.ModelNumber.Value.ToUpper.Trim = m.ToUpper.Trim Then
+                If radio.ModelNumber IsNot Nothing Then
+                    If radio.ModelNumber.Value.ToUpper.Trim = m.ToUpper.Trim Then
                         ' Returns the list's own spelling of the model number, not the trimmed or
                         ' upper-cased input.
-                        Return display.ModelNumber.Value
+                        Return radio.ModelNumber.Value
                     End If
                 End If
             Next
@@ -41,22 +41,22 @@ Module SubsModels
                 ' Drops everything before the first space; for example "Radio ab12" becomes "
                 ' ab12", then "AB12".
                 modelString = m.Remove(0, indx).Trim.ToUpper
-                For Each display In MyRadios
-                    If display.ModelNumber IsNot Nothing AndAlso display.ModelNumber.Value.ToUpper.Trim = modelString Then
-                        Return display.ModelNumber.Value
+                For Each radio In MyRadios
+                    If radio.ModelNumber IsNot Nothing AndAlso radio.ModelNumber.Value.ToUpper.Trim = modelString Then
+                        Return radio.ModelNumber.Value
                     End If
                 Next
-                For Each display In MyRadios
-                    If display.ModelNumber IsNot Nothing Then
-                        If display.ModelNumber.Value.ToUpper.Trim = modelString Then
-                            Return display.ModelNumber.Value
+                For Each radio In MyRadios
+                    If radio.ModelNumber IsNot Nothing Then
+                        If radio.ModelNumber.Value.ToUpper.Trim = modelString Then
+                            Return radio.ModelNumber.Value
                         Else ' try to find if its close and only letting it slide if at least 3 chaacteros in word were a match
                             ' A list entry whose upper-cased model number merely contains the
                             ' stripped text counts when that text has at least 3 characters; for
                             ' example "AB1" matches "XAB12". Exact matches are checked over the
                             ' whole list first, so a partial match is returned only when none exists.
-                            If modelString.Length >= 3 And display.ModelNumber.Value.ToUpper.Contains(modelString) Then
-                                Return display.ModelNumber.Value
+                            If modelString.Length >= 3 And radio.ModelNumber.Value.ToUpper.Contains(modelString) Then
+                                Return radio.ModelNumber.Value
                             End If
                         End If
                     End If
