@@ -740,13 +740,13 @@ Partial Public Class Manager
 
     Public Sub StoreRepeaterSettings()
 
-        Dim z As Integer
+        Dim Entry As Integer
 
-        Dim s1 As String
-        Dim S12 As String = ""
-        Dim S11 As String = ""
-        Dim S22 As String = ""
-        Dim S21 As String = ""
+        Dim CellText As String
+        Dim FromMask As String = ""
+        Dim FromId As String = ""
+        Dim ToMask As String = ""
+        Dim ToId As String = ""
 
 
         ' Repeater commands are queued only while the enable control is enabled. In BASIC view,
@@ -771,20 +771,20 @@ Partial Public Class Manager
 
             PutInCommandQueue(CurrentRadio.RepeaterDelay)
 
-            For z = 1 To RepeaterGrid.RowCount
+            For Entry = 1 To RepeaterGrid.RowCount
 
                 'Convert the number to 4 digit hex BEFORE converting it to binary
-                s1 = Strings.Right("0000" & Trim(RepeaterGrid.Item(0, z - 1).Value), 4)
-                ConvertMask(s1, S11, S12)
+                CellText = Strings.Right("0000" & Trim(RepeaterGrid.Item(0, Entry - 1).Value), 4)
+                ConvertMask(CellText, FromId, FromMask)
 
-                s1 = Strings.Right("0000" & Trim(RepeaterGrid.Item(1, z - 1).Value), 4)
-                ConvertMask(s1, S21, S22)
+                CellText = Strings.Right("0000" & Trim(RepeaterGrid.Item(1, Entry - 1).Value), 4)
+                ConvertMask(CellText, ToId, ToMask)
 
 
                 ' Rows are numbered from 1 in the command: grid row 0 is sent as ATX 1 followed by
                 ' the four converted values. Trim removes the leading space that Str adds to
                 ' positive numbers.
-                PutInCommandQueue("ATX", Trim(Str(z)) & " " & S11 & " " & S12 & " " & S21 & " " & S22 & vbCr)
+                PutInCommandQueue("ATX", Trim(Str(Entry)) & " " & FromId & " " & FromMask & " " & ToId & " " & ToMask & vbCr)
 
             Next
 
