@@ -245,19 +245,19 @@ Public Class Logger
 
     End Sub
     Sub TimeStampInLog()
-        Dim txtX As String
-        Dim B As DateTime = DateAndTime.Now
+        Dim StampText As String
+        Dim StampTime As DateTime = DateAndTime.Now
         ' Keeps the byte count from the last stamp, so no new stamp is written until another byte
         ' is logged; -1 lets the first call write.
-        Static x As Integer = -1
+        Static LastStampedCount As Integer = -1
 
-        If x <> BytesLogged Then
-            x = BytesLogged
-            txtX = vbCrLf & ">>TIME " & B.Date.ToShortDateString & " " & B.TimeOfDay.ToString & "<<" & vbCrLf
+        If LastStampedCount <> BytesLogged Then
+            LastStampedCount = BytesLogged
+            StampText = vbCrLf & ">>TIME " & StampTime.Date.ToShortDateString & " " & StampTime.TimeOfDay.ToString & "<<" & vbCrLf
             Try
                 ' Errors are swallowed, including when no writer is open; the text reaches the
                 ' file with the next flushed byte or on close.
-                objStreamWriter.Write(txtX)
+                objStreamWriter.Write(StampText)
             Catch ex As Exception
             End Try
         End If

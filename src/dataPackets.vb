@@ -39,26 +39,26 @@ Class DataPackets
     ''' then scans again to point OldestIDX at the new smallest. An empty store is left as it was.
     ''' </summary>
     Public Sub DeleteOldest()
-        Dim pk, dk, ok As Integer
-        dk = Integer.MaxValue : ok = -1
+        Dim PacketKey, SmallestIDX, OldestKey As Integer
+        SmallestIDX = Integer.MaxValue : OldestKey = -1
         Dim itm As DataPacket
-        For Each pk In Packets.Keys
-            itm = Packets(pk)
-            If itm.IDX < dk Then
-                dk = itm.IDX
-                ok = pk
+        For Each PacketKey In Packets.Keys
+            itm = Packets(PacketKey)
+            If itm.IDX < SmallestIDX Then
+                SmallestIDX = itm.IDX
+                OldestKey = PacketKey
             End If
         Next
-        If ok >= 0 And Packets.ContainsKey(ok) Then Packets.Remove(ok)
-        ok = -1 : dk = Integer.MaxValue
-        For Each pk In Packets.Keys
-            itm = Packets(pk)
-            If itm.IDX < dk Then
-                dk = itm.IDX
-                ok = pk
+        If OldestKey >= 0 And Packets.ContainsKey(OldestKey) Then Packets.Remove(OldestKey)
+        OldestKey = -1 : SmallestIDX = Integer.MaxValue
+        For Each PacketKey In Packets.Keys
+            itm = Packets(PacketKey)
+            If itm.IDX < SmallestIDX Then
+                SmallestIDX = itm.IDX
+                OldestKey = PacketKey
             End If
         Next
-        If ok >= 0 Then OldestIDX = ok
+        If OldestKey >= 0 Then OldestIDX = OldestKey
     End Sub
     ''' <summary>
     ''' Returns -1 when idx is not stored, and otherwise the number of positions where the two
