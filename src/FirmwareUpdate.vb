@@ -309,29 +309,29 @@ Public Class FirmwareUpdate
 
     End Sub
     ''' <summary>
-    ''' Static locals keep their values between ticks. StateCounter holds the state seen on the last
+    ''' Static locals keep their values between ticks. LastState holds the state seen on the last
     ''' tick, so a change of state can be detected before the Select acts.
     ''' </summary>
     Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles Timer1.Tick
         Static StateTim As DateTime = Now
         Static commandtimer As DateTime = Now
         Static pingCount As Integer = 0
-        Static pingreply As Integer = 0
-        Static StateCounter As Integer = -1
-        Static SendFirmwareTimer As Integer = 0
+        Static ResetAttempts As Integer = 0
+        Static LastState As Integer = -1
+        Static MsInState As Integer = 0
         Static KeepAliveTimer As Integer = 0
         Static MyBootThread As Threading.Thread
         Dim prevState As Integer = 0
         Try
             UpdateStatusInfo()
-            ' SendFirmwareTimer counts milliseconds spent in the current state. Example: it is
+            ' MsInState counts milliseconds spent in the current state. Example: it is
             ' reset to 0 on the first tick in a state and reaches 1500 on the seventh, so a ">
             ' 1500" test first passes on the eighth tick, about 1.75 s in.
-            SendFirmwareTimer += Timer1.Interval
+            MsInState += Timer1.Interval
             'deal with state change
-            If StateCounter <> BootloaderState Then
-                SendFirmwareTimer = 0
-                StateCounter = BootloaderState
+            If LastState <> BootloaderState Then
+                MsInState = 0
+                LastState = BootloaderState
             End If
             ' Runs before the Select, so a Stop press overrides whatever state the tick would have
             ' handled.
@@ -369,7 +369,7 @@ Public Class FirmwareUpdate
                     BootStateText.Visible = True
                     StopButton.Enabled = True
                     StopButton.Visible = True
-                    pingreply = 0
+                    ResetAttempts = 0
                     HearTheBootloader = False
                     UploadInProgress = True
                     ' Clears received data so that responses left over from before the update are
@@ -384,10 +384,10 @@ Public Class FirmwareUpdate
                     BootStateText.Text = "Reset"
                     BootStateText.Visible = True
                     pingCount = 0
-                    ' pingreply counts passes through RESETRADIO since the last start. The check
+                    ' ResetAttempts counts passes through RESETRADIO since the last start. The check
                     ' below runs after the Select and overrides it, so the eleventh pass fails
                     ' with FAILEDWAKUP.
-                    pingreply += 1
+                    ResetAttempts += 1
                     Select Case TargetBootMethod
                         Case BOOTLOADERS.BOOT_NONE
                             BootloaderState = BootStates.GOTO_IDLE
@@ -400,7 +400,7 @@ Public Class FirmwareUpdate
                         Case Else
                             BootloaderState = BootStates.GOTO_IDLE
                     End Select
-                    If pingreply > 10 Then
+                    If ResetAttempts > 10 Then
                         BootloaderState = BootStates.FAILEDWAKUP
                     End If
 
@@ -473,9 +473,9 @@ Public Class FirmwareUpdate
                             BootloaderState = BootStates.GOTO_IDLE
                         Case BOOTLOADERS.BOOT_2012
                             ' Waits about 1.75 s in this state before sending +++ (see the
-                            ' SendFirmwareTimer example above). Received data is cleared first, so
+                            ' MsInState example above). Received data is cleared first, so
                             ' the OK checked in WAITCOMMANDMODE comes from this +++.
-                            If SendFirmwareTimer > 1500 Then
+                            If MsInState > 1500 Then
                                 ClearMyComData()
                                 Manager.MyCommPipe.Write("+++")
                                 commandtimer = Now
