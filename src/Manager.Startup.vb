@@ -541,7 +541,7 @@ Partial Public Class Manager
     ''' handles keys as usual.
     ''' </summary>
     Private Sub TerminalWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TerminalWindow.KeyPress
-        Static lastESCtimer As Integer = 0
+        Static EscapeCount As Integer = 0
         Static lastESC As Date
 
         Try
@@ -557,13 +557,13 @@ Partial Public Class Manager
                         Else
                             MyCommPipe.Write(writeme)
                         End If
-                        lastESCtimer += 1
+                        EscapeCount += 1
                         lastESC = Now
                     Case ChrW(Keys.Enter)
                         ' Enter resets the ComTimer count and the Escape counter before the
                         ' carriage return is sent.
                         ComTimer = 0
-                        lastESCtimer = 0
+                        EscapeCount = 0
                         MyCommPipe.Write(writeme)
                         e.Handled = True
 
@@ -577,7 +577,7 @@ Partial Public Class Manager
                         End If
 
                     Case Else
-                        lastESCtimer = 0
+                        EscapeCount = 0
                         MyCommPipe.Write(writeme)
                         ' Setting Handled stops the control from processing the key itself, so the
                         ' character goes only to the radio.
@@ -605,10 +605,6 @@ Partial Public Class Manager
     Public Function ProcessRadioErrors() As Boolean
 
         Dim CmdSentToRadio As String = UCase(CurrentCommand.CommandSent)
-        Dim linecount As Integer = CurrentCommand.TotalLines             'How many lines returned
-        Dim strReturnedLine3 As String
-        ' With three returned lines this reads Lines(2); with one line or none it stays empty.
-        If linecount > 1 Then strReturnedLine3 = Lines(linecount - 1) Else strReturnedLine3 = ""
 
         ProcessRadioErrors = False
         Select Case CmdSentToRadio
