@@ -145,18 +145,18 @@ Public Class BERT
     ''' a failure drops the rest of the batch.
     ''' </summary>
     Public Sub AddNewBytes(ByRef Bts() As Byte)
-        Dim tb As Integer = 0
+        Dim RxByte As Integer = 0
         Dim inch As Integer = 0
-        Dim inserts As Integer = 0
+        Dim ByteIndex As Integer = 0
         Dim Tspan As TimeSpan
         Static ShowLatest As Boolean = True
         Dim MissCount As Integer
         Dim PacketSize As Integer
 
         Try
-            inserts = 0
-            While (inserts < Bts.Count)
-                tb = Bts(inserts)
+            ByteIndex = 0
+            While (ByteIndex < Bts.Count)
+                RxByte = Bts(ByteIndex)
                 ' An empty buffer means this byte opens a packet; the expected message is latched
                 ' here, and the display is cleared or trimmed.
                 If PacketBytes.Count = 0 Then
@@ -174,7 +174,7 @@ Public Class BERT
                         End If
                     End If
                 End If
-                PacketBytes.Add(tb)
+                PacketBytes.Add(RxByte)
                 ' The gap must be taken before LastByteTime is updated on the next line.
                 ByteTime = Now.Subtract(LastByteTime)
                 LastByteTime = Now
@@ -191,15 +191,15 @@ Public Class BERT
                         Count_RXpackets = Count_RXpackets + 1
                         Tspan = Now.Subtract(LastTX_Time)
                         ResetRXpacketVars()
-                        PacketBytes.Add(tb)
+                        PacketBytes.Add(RxByte)
                     Else ' This is noise here just ignore the data and set up for a packet
                         ResetRXpacketVars()
-                        PacketBytes.Add(tb)
+                        PacketBytes.Add(RxByte)
                     End If
                 End If
 
-                CurrentPacket = CurrentPacket & Chr(tb)
-                ShowInbouncBertData(tb)
+                CurrentPacket = CurrentPacket & Chr(RxByte)
+                ShowInbouncBertData(RxByte)
                 ' Trim on both sides lets an echoed CR/LF or spaces at either end still match.
                 If PacketBytes.Count >= SentTX_MessageToFind.Count Then
                     If CurrentPacket.Trim = SentTX_MessageToFind.Trim Then
@@ -236,19 +236,19 @@ Public Class BERT
                         Tspan = Now.Subtract(LastTX_Time)
                     End If
                 End If
-                inserts = inserts + 1
+                ByteIndex = ByteIndex + 1
                 ' For expected messages over 5 characters, the rest of the batch is taken in bulk
                 ' until one byte short of the expected length, with no gap timing or history
                 ' entry. The outer loop then adds the last byte and compares. Example: expected 23
                 ' characters, so this loop stops at 22.
                 If SentTX_MessageToFind.Count > 5 Then
-                    While PacketBytes.Count < SentTX_MessageToFind.Count - 1 And inserts < Bts.Count
-                        tb = Bts(inserts)
-                        ShowInbouncBertData(tb)
-                        PacketBytes.Add(tb)
-                        CurrentPacket = CurrentPacket & Chr(tb)
+                    While PacketBytes.Count < SentTX_MessageToFind.Count - 1 And ByteIndex < Bts.Count
+                        RxByte = Bts(ByteIndex)
+                        ShowInbouncBertData(RxByte)
+                        PacketBytes.Add(RxByte)
+                        CurrentPacket = CurrentPacket & Chr(RxByte)
                         Count_RXbytes = Count_RXbytes + 1
-                        inserts = inserts + 1
+                        ByteIndex = ByteIndex + 1
                     End While
                 End If
             End While
