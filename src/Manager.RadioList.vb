@@ -74,7 +74,7 @@ Partial Public Class Manager
                         I += 1
                     End If
                 End While
-                Sub1.SelectThisTab(Me.TC_Interaction, TAB_TP_Basic)
+                GeneralSubs.SelectThisTab(Me.TC_Interaction, TAB_TP_Basic)
             Case Manager.viewMODES.EXPERT
                 Me.TC_Interaction.SelectedIndex = 1
                 Me.Product_InfoBox.Visible = True

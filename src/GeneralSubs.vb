@@ -2,7 +2,7 @@ Imports System.IO
 
 Imports RadioManager.Subs
 
-Module Sub1
+Module GeneralSubs
 
     Public DATE_MIN As Date = #1/1/1800#
 
