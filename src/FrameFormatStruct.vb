@@ -1,4 +1,4 @@
-#Region "Class for Parsing .ini FILE   "
+#Region "WMX frame format value and text"
 
 ''' <summary>
 ''' Pairs an integer value with its text; the constructor only copies both arguments and never
