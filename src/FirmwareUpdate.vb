@@ -206,7 +206,7 @@ Public Class FirmwareUpdate
             ' Falls back to the desktop when no folder has been remembered or the remembered
             ' folder no longer exists.
             If (String.IsNullOrEmpty(DirectoryName)) Or System.IO.Directory.Exists(DirectoryName) = False Then
-                DirectoryName = Environment.GetFolderPath(Environment.SpecialFolder.Desktop).ToString
+                DirectoryName = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
             End If
             While Not HaveFirmwareFlag
                 OpenFileDialog1.InitialDirectory = DirectoryName

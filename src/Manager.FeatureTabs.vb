@@ -50,7 +50,7 @@ Partial Public Class Manager
   ''' is set on every call, whether or not the mask changed.
   ''' </summary>
   Private Sub RXallButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RXallButton.CheckedChanged
-    If CStr(sender.GetType.ToString) = (CStr(AddrMask.GetType.ToString)) Then
+    If sender.GetType.ToString = AddrMask.GetType.ToString Then
 
     Else
       If RXallButton.Checked Then AddrMask.Text = "0000"
@@ -64,7 +64,7 @@ Partial Public Class Manager
   ''' than "0000".
   ''' </summary>
   Private Sub RXmeButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RXmeButton.CheckedChanged
-    If CStr(sender.GetType.ToString) = (CStr(AddrMask.GetType.ToString)) Then
+    If sender.GetType.ToString = AddrMask.GetType.ToString Then
 
     Else
       If RXmeButton.Checked Then AddrMask.Text = "FFFF"
@@ -337,15 +337,12 @@ Partial Public Class Manager
   ''' they override what the feature data set.
   ''' </summary>
   Public Sub BuildFeatureTabs(ByVal Rad As TornetoModel)
-    Dim temprad As TornetoModel
     Dim Idx As Integer
     Dim tempcom As SerialComPort
     Dim oldIdx As Integer = TC_Interaction.SelectedIndex
 
-    temprad = Rad
-
     ' A null model leaves every control as the previous call set it.
-    If IsNothing(temprad) Then Exit Sub
+    If IsNothing(Rad) Then Exit Sub
 
     ' The version box turns green only when the firmware meets MinBootRev and the trimmed version
     ' string is not empty. Because And does not short-circuit, VersionIsAtLeast also runs on an
