@@ -133,10 +133,9 @@ Public Class TelnetClient
             Dim bytData() As Byte = System.Text.Encoding.GetEncoding(28591).GetBytes(s)
 
             'Enqueue the data into our outbound buffer 
-            Dim SyncObject As Object = OutQ.SyncRoot
             ' Uses the same SyncRoot lock the worker holds while dequeuing, so a chunk is never
             ' taken off OutQ halfway through an Enqueue.
-            SyncLock (SyncObject)
+            SyncLock OutQ.SyncRoot
                 'Add data to our out queue
                 OutQ.Enqueue(bytData)
             End SyncLock
@@ -162,8 +161,7 @@ Public Class TelnetClient
     ''' </summary>
     Public Function WriteBytes(ByRef b() As Byte) As Boolean
         Try
-            Dim SyncObject As Object = OutQ.SyncRoot
-            SyncLock (SyncObject)
+            SyncLock OutQ.SyncRoot
                 'Add data to our out queue
                 OutQ.Enqueue(b)
             End SyncLock
@@ -177,8 +175,7 @@ Public Class TelnetClient
 
         Try
             byTemp(0) = bt
-            Dim SyncObject As Object = OutQ.SyncRoot
-            SyncLock (SyncObject)
+            SyncLock OutQ.SyncRoot
                 'Add data to our out queue
                 OutQ.Enqueue(byTemp)
             End SyncLock
@@ -342,11 +339,10 @@ Public Class TelnetClient
                     'If we can write and we are connected then start the writing
                     If ClientStream.CanWrite And ClientStream.CanRead Then
                         'Get the data out of our write queue and write it to the stream
-                        Dim SyncObject As Object = OutQ.SyncRoot
                         ' The lock stays held during the network write, so Write calls block until
                         ' the chunk is sent; with the 40 ms sleep this sends roughly 25 chunks per
                         ' second at most.
-                        SyncLock (SyncObject)
+                        SyncLock OutQ.SyncRoot
                             If OutQ IsNot Nothing Then
                                 'If we have data then lets write it
                                 If OutQ.Count > 0 Then
