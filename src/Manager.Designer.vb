@@ -230,7 +230,7 @@ Partial Class Manager
         Me.OB_OTABaudList = New System.Windows.Forms.ComboBox()
         Me.MaxPacketLabel = New System.Windows.Forms.Label()
         Me.MaxPacket = New System.Windows.Forms.NumericUpDown()
-        Me.RemoteAccessLabel = New System.Windows.Forms.CheckBox()
+        Me.RemoteAccessCheck = New System.Windows.Forms.CheckBox()
         Me.LBL_PriProtocol = New System.Windows.Forms.Label()
         Me.CB_PrimaryProtocol = New System.Windows.Forms.ComboBox()
         Me.LBL_AltProtocol = New System.Windows.Forms.Label()
@@ -1863,7 +1863,7 @@ Partial Class Manager
         Me.PNL_OTAbaud.Controls.Add(Me.OB_OTABaudList)
         Me.PNL_OTAbaud.Controls.Add(Me.MaxPacketLabel)
         Me.PNL_OTAbaud.Controls.Add(Me.MaxPacket)
-        Me.PNL_OTAbaud.Controls.Add(Me.RemoteAccessLabel)
+        Me.PNL_OTAbaud.Controls.Add(Me.RemoteAccessCheck)
         Me.PNL_OTAbaud.Controls.Add(Me.LBL_PriProtocol)
         Me.PNL_OTAbaud.Controls.Add(Me.CB_PrimaryProtocol)
         Me.PNL_OTAbaud.Controls.Add(Me.LBL_AltProtocol)
@@ -1909,15 +1909,15 @@ Partial Class Manager
         Me.MaxPacket.Size = New System.Drawing.Size(70, 20)
         Me.MaxPacket.TabIndex = 3
         '
-        'RemoteAccessLabel
+        'RemoteAccessCheck
         '
-        Me.RemoteAccessLabel.AutoSize = True
-        Me.RemoteAccessLabel.Location = New System.Drawing.Point(10, 68)
-        Me.RemoteAccessLabel.Name = "RemoteAccessLabel"
-        Me.RemoteAccessLabel.Size = New System.Drawing.Size(102, 17)
-        Me.RemoteAccessLabel.TabIndex = 4
-        Me.RemoteAccessLabel.Text = "Remote Access"
-        Me.RemoteAccessLabel.UseVisualStyleBackColor = True
+        Me.RemoteAccessCheck.AutoSize = True
+        Me.RemoteAccessCheck.Location = New System.Drawing.Point(10, 68)
+        Me.RemoteAccessCheck.Name = "RemoteAccessCheck"
+        Me.RemoteAccessCheck.Size = New System.Drawing.Size(102, 17)
+        Me.RemoteAccessCheck.TabIndex = 4
+        Me.RemoteAccessCheck.Text = "Remote Access"
+        Me.RemoteAccessCheck.UseVisualStyleBackColor = True
         '
         'LBL_PriProtocol
         '

@@ -369,12 +369,12 @@ Partial Public Class Manager
     InitializeHexTextBox(TB_ListenAddr, Rad.ListenID)
     ListenIDlabel.Visible = TB_ListenAddr.Visible
 
-    ' BCLcheck, HW_Flow_Control and RemoteAccessLabel are initialized again further down from
+    ' BCLcheck, HW_Flow_Control and RemoteAccessCheck are initialized again further down from
     ' other model properties; the last call decides their final state.
     InitializeCheckboxFeature(BCLcheck, Rad.GetFeature("ATBC"), False)
 
     InitializeCheckboxFeature(HW_Flow_Control, Rad.GetFeature("ATCH"), False)
-    RemoteAccessLabel.Visible = InitializeCheckboxFeature(RemoteAccessLabel, Rad.GetFeature("ATRV"), True)
+    RemoteAccessCheck.Visible = InitializeCheckboxFeature(RemoteAccessCheck, Rad.GetFeature("ATRV"), True)
 
 
     InitializeCheckboxFeature(DataMuteCheck, Rad.GetFeature("DATAMUTE"), False)
@@ -383,7 +383,7 @@ Partial Public Class Manager
     MaxPacketLabel.Visible = InitializeUpDnIntFeature(MaxPacket, Rad.MaxPacketSize)
 
     InitializeCheckboxFeature(BCLcheck, Rad.BusyChanLock, False)
-    InitializeCheckboxFeature(RemoteAccessLabel, Rad.RemoteAccess, True)
+    InitializeCheckboxFeature(RemoteAccessCheck, Rad.RemoteAccess, True)
 
     'Serial Port Group
     If Not Rad.ComPorts Is Nothing Then

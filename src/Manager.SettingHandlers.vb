@@ -339,7 +339,7 @@ Partial Public Class Manager
 
     ' ****************************************************************************
     ' ****************************************************************************
-    Private Sub RemoteAccessCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoteAccessLabel.CheckedChanged
+    Private Sub RemoteAccessCheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoteAccessCheck.CheckedChanged
         UpdateOTA.Checked = True
 
     End Sub
