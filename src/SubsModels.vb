@@ -48,16 +48,13 @@ Module SubsModels
                 Next
                 For Each radio In MyRadios
                     If radio.ModelNumber IsNot Nothing Then
-                        If radio.ModelNumber.Value.ToUpper.Trim = modelString Then
+                        ' try to find if its close and only letting it slide if at least 3 chaacteros in word were a match
+                        ' A list entry whose upper-cased model number merely contains the
+                        ' stripped text counts when that text has at least 3 characters; for
+                        ' example "AB1" matches "XAB12". Exact matches are checked over the
+                        ' whole list first, so a partial match is returned only when none exists.
+                        If modelString.Length >= 3 And radio.ModelNumber.Value.ToUpper.Contains(modelString) Then
                             Return radio.ModelNumber.Value
-                        Else ' try to find if its close and only letting it slide if at least 3 chaacteros in word were a match
-                            ' A list entry whose upper-cased model number merely contains the
-                            ' stripped text counts when that text has at least 3 characters; for
-                            ' example "AB1" matches "XAB12". Exact matches are checked over the
-                            ' whole list first, so a partial match is returned only when none exists.
-                            If modelString.Length >= 3 And radio.ModelNumber.Value.ToUpper.Contains(modelString) Then
-                                Return radio.ModelNumber.Value
-                            End If
                         End If
                     End If
 
