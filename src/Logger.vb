@@ -157,7 +157,8 @@ Public Class Logger
     End Sub
     Public Sub OpenLogStream(ByVal Fname As String)
         Try
-            If Path.GetDirectoryName(Fname) <> "" AndAlso Not Directory.Exists(Path.GetDirectoryName(Fname)) Then Directory.CreateDirectory(Path.GetDirectoryName(Fname))
+            Dim Folder As String = Path.GetDirectoryName(Fname)
+            If Folder <> "" Then Directory.CreateDirectory(Folder)
             If objStreamWriter Is Nothing Then
                 ' Append mode adds to an existing file instead of replacing it.
                 objStreamWriter = New StreamWriter(Fname, True)
