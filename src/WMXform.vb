@@ -337,9 +337,9 @@ Public Class WMXform
         Dim FirstID As Integer
         Dim LastID As Integer
         If CB_Filter.Checked Then
-            FirstID = Val(Me.FirstID.Text)
-            LastID = Val(Me.LastID.Text)
-            If WXmsg.Source < FirstID Or WXmsg.Source > LastID Then
+            FirstID = Subs.HexToDec(Me.FirstID.Text)
+            LastID = Subs.HexToDec(Me.LastID.Text)
+            If Subs.HexToDec(WXmsg.Source) < FirstID Or Subs.HexToDec(WXmsg.Source) > LastID Then
 
                 Exit Sub
             End If
@@ -591,7 +591,7 @@ Public Class WMXform
         If SOT_Start_index > 0 And End_Of_Data_index > SOT_Start_index _
             And End_Of_Transmission_Index < MAX_WMX_LEN And End_Of_Data_index < End_Of_Transmission_Index And SOT_Start_index < End_Of_Data_index Then
             WMXindex = 2
-            S1 = Mid(WMX, WMXindex, 2)
+            S1 = Mid(WMX, WMXindex, 1)
             NewWMX.Destination = ""
             While Asc(S1) >= 48 And StringIndex < 5 And WMXindex < SOT_Start_index
                 NewWMX.Destination = NewWMX.Destination + S1
@@ -639,11 +639,12 @@ Public Class WMXform
             End If
             WMXindex = SOT_Start_index + 1
             StringIndex = 0
-            While WMXindex < End_Of_Data_index - SOT_Start_index
-                CH = CByte(Mid(WMX, WMXindex, 1))
+            NewWMX.DataBytes = New Byte(End_Of_Data_index - SOT_Start_index) {}
+            While WMXindex < End_Of_Data_index - 1
+                CH = AscW(Mid(WMX, WMXindex, 1))
                 If CH = WMX_DIN_E Then
                     WMXindex = WMXindex + 1
-                    CH = CByte(Mid(WMX, WMXindex, 1))
+                    CH = AscW(Mid(WMX, WMXindex, 1))
                     NewWMX.DataBytes(StringIndex) = WMX_DIN_E - CH
                 Else
                     NewWMX.DataBytes(StringIndex) = CH
@@ -735,11 +736,11 @@ Public Class WMXform
                     If Not CurrentRadio.Crypto Is Nothing Then
                         If CurrentRadio.Crypto.Value > 0 Then         'Crypto is expressed as ASCII from the Supervisor
                             BinaryText = TextBox1.Text.ToCharArray
-                            ByteCount = EncryptIfNeeded(BinaryText, BinaryText.Length)
-                            NewWMX.DataBytes = BinaryEncodeWMX(TextBox1.Text.ToCharArray, NewWMX.ByteCount, IsHEXbytes)
+                            NewWMX.ByteCount = EncryptIfNeeded(BinaryText, BinaryText.Length)
+                            NewWMX.DataBytes = BinaryEncodeWMX(BinaryText, NewWMX.ByteCount, IsHEXbytes)
                         Else
                             NewWMX.ByteCount = TextBox1.Text.Length
-                            NewWMX.DataBytes = BinaryEncodeWMX(BinaryText, BinaryText.Count, IsHEXbytes)
+                            NewWMX.DataBytes = BinaryEncodeWMX(TextBox1.Text.ToCharArray, NewWMX.ByteCount, IsHEXbytes)
                         End If
                     Else
                         NewWMX.ByteCount = TextBox1.Text.Length
@@ -820,7 +821,7 @@ Public Class WMXform
                 UD_Seq.Value = UD_Seq.Value + 1
             End If
         Catch ex As Exception
-
+            MsgBox("WMX message not sent: " & ex.Message)
         End Try
 
     End Sub
@@ -832,7 +833,7 @@ Public Class WMXform
         Dim StringItem As String = ""
         TXBX_OutBoundWMX.Clear()
         For i = 0 To S.Count - 1
-            v = Convert.ToByte(S(i))
+            v = Asc(S(i))
             StringItem = Hex(v)
             If StringItem.Length = 1 Then StringItem = "0" & StringItem
             StringItem = StringItem & " "
@@ -886,14 +887,14 @@ Public Class WMXform
     Private Function EncryptIfNeeded(ByRef bdata As Char(), L As Integer) As Integer
         Dim i As Integer
 
-        EncryptIfNeeded = 0
+        EncryptIfNeeded = L
         If L = 0 Then Return 0
         If Not CurrentRadio.Crypto Is Nothing Then         'Crypto is expressed as ASCII from the Supervisor
             If CurrentRadio.Crypto.Value = 1 Then
                 EncryptIfNeeded = L
 
                 If EncryptIfNeeded < 16 Then
-                    For i = L To 16
+                    For i = L + 1 To 16
                         Try
                             If bdata.Length < i Then
                                 ReDim Preserve bdata(i - 1)
@@ -904,7 +905,7 @@ Public Class WMXform
                     Next
                 End If
                 CryptoSubs.Encryptme(bdata)
-                EncryptIfNeeded = L
+                EncryptIfNeeded = bdata.Length
             End If
         End If
     End Function

@@ -20,11 +20,15 @@ Public Class DataModeToolsTests
         ctl.GetType.GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
     End Sub
 
-    ''' <summary>Answers each modal dialog that opens (colour, file) as its button would.</summary>
+    ''' <summary>How many dialogs Answer has closed.</summary>
+    Private Shared Answered As Integer
+
+    ''' <summary>Answers each modal dialog that opens (colour, file, message) as its button would.</summary>
     Private Shared Function Answer(ByVal result As DialogResult) As Timer
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each d In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList
+                                   Answered += 1
                                    d.DialogResult = result
                                Next
                            End Sub
@@ -97,6 +101,27 @@ Public Class DataModeToolsTests
             RadioHarness.Pump(Function() w.ErrCount.Text <> errors)
             w.Button3.PerformClick()
             Assert.Contains("Dest ID too long", Manager.MyTextViewer.RichTextBox1.Text)
+            ' With AES on, the text goes out as one encrypted block of 16, as the TCP link carries
+            ' it (Latin-1); with it off, or on SCR (done by the radio), as typed.
+            Dim crypto As FeatureSetting = CurrentRadio.Crypto
+            Dim latin As Text.Encoding = Text.Encoding.GetEncoding(28591)
+            Dim block() As Char = ("hello" & New String(Chr(0), 11)).ToCharArray
+            CryptoSubs.Encryptme(block)
+            For Each value As String In {"1", "0", "2"}
+                CurrentRadio.Crypto = New FeatureSetting("", value, True)
+                w.RxMessageView.Rows.Clear()
+                w.SendButton.PerformClick()
+                Assert.True(RadioHarness.Pump(Function() w.RxMessageView.Rows.Count > 0 AndAlso w.RxMessageView.Rows(0).Cells("Data").Value IsNot Nothing), value)
+                Assert.Equal(If(value = "1", latin.GetString(latin.GetBytes(block)), "hello"), w.RxMessageView.Rows(0).Cells("Data").Value)
+            Next
+            CurrentRadio.Crypto = crypto
+            ' A frame too long to build is reported, not dropped without a word.
+            w.TextBox1.Text = New String("x"c, 1200)
+            Answered = 0
+            Using dialogs = Answer(DialogResult.OK)
+                w.SendButton.PerformClick()
+            End Using
+            Assert.Equal(1, Answered)
         End Using
     End Sub
 
@@ -241,6 +266,19 @@ Public Class DataModeToolsTests
         Assert.Equal("12", p.Source)
         Assert.Equal({7, -85, &H40}, {p.Sequence, p.RSSI, CInt(p.ControlByte)})
         Assert.Equal("A" & Chr(3) & "B" & Chr(16) & "C", New String(CType(p.DataBytes, Char())))
+        ' The filter's IDs are hexadecimal, as the sources are.
+        w.CB_Filter.Checked = True
+        w.FirstID.Text = "0010"
+        w.LastID.Text = "001F"
+        For Each source As String In {"1A", "20"}
+            w.WMXdataStream(Chr(1) & "@34!" & source & Chr(2) & "A" & Chr(16) & Chr(3) & Chr(4))
+        Next
+        Assert.Equal({"1A", "12"}, w.RxMessageView.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("Source").Value))
+        ' ProcessWMX reads a frame given without its SOH the same way.
+        Dim q As New WMXform.WMSpacket
+        w.ProcessWMX(q, "@34!12" & Chr(2) & "A" & Chr(255) & Chr(252) & "B" & Chr(16) & Chr(3) & Chr(4))
+        Assert.Equal({"34", "3"}, {q.Destination, q.ByteCount})
+        Assert.Equal(New Byte() {65, 3, 66}, CType(q.DataBytes, Byte()).Take(3))
         w.Dispose()
     End Sub
 
