@@ -235,11 +235,15 @@ Partial Public Class Manager
     End Sub
 
     ''' <summary>
-    ''' The field must hold an integer number of milliseconds, or Integer.Parse throws. The sleep
-    ''' runs on the UI thread, so the form is frozen for that time.
+    ''' The field must hold an integer number of milliseconds; otherwise a message asks for one and
+    ''' nothing is sent. The sleep runs on the UI thread, so the form is frozen for that time.
     ''' </summary>
     Private Sub resetATCTButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles resetATCTButton.Click
-        Dim FixTime As Integer = Integer.Parse(atctFixTime.Text)
+        Dim FixTime As Integer
+        If Not Integer.TryParse(atctFixTime.Text, FixTime) Then
+            MsgBox("Enter the fix time in milliseconds.")
+            Exit Sub
+        End If
         ' The pause between the "+++" escape and the ATCT command leaves the Hayes guard time, so
         ' the modem can see the escape on its own before the command arrives.
         MyCommPipe.Write("+++")

@@ -10,8 +10,8 @@ Imports System.Text
 ''' </summary>
 Public Class TelnetServer
     ''' <summary>
-    ''' The listener is created in StartListen if none exists, and the worker builds a new one on
-    ''' every pass before it accepts a client.
+    ''' The listener is created in StartListen if none exists, and the worker stops it and builds a
+    ''' new one on every pass before it accepts a client.
     ''' </summary>
     Dim ServerSocket As TcpListener
     ''' <summary>
@@ -199,8 +199,8 @@ Public Class TelnetServer
 
     ''' <summary>
     ''' Sequence: resolve the local address, create the listener if absent, hold OKtoConnect False
-    ''' while any listening socket is closed, start the worker once, then allow connections and
-    ''' reset the remote info and uptime.
+    ''' while any listening socket is closed, start the worker if none runs, then allow connections
+    ''' and reset the remote info and uptime.
     ''' </summary>
     Public Function StartListen() As Boolean
         'start listening process for this server
@@ -233,9 +233,9 @@ Public Class TelnetServer
                 ServerSocket.Server.Close()
                 System.Threading.Thread.Sleep(200)
             End If
-            ' The thread is created only once. Later calls reuse it, and reconnection depends on
-            ' OKtoConnect toggling back to True.
-            If ClientSub Is Nothing Then
+            ' The thread is created once, and again only if it has ended. Later calls reuse it, and
+            ' reconnection depends on OKtoConnect toggling back to True.
+            If ClientSub Is Nothing OrElse Not ClientSub.IsAlive Then
                 ClientSub = New Thread(AddressOf TelnetServerTask)
                 ClientSub.Start()      'connect to client
             End If
@@ -340,6 +340,7 @@ Public Class TelnetServer
                             If ServerSocket Is Nothing Then
                                 ServerSocket = New TcpListener(MyServerIP, CInt(MyServerPort))
                             Else
+                                ServerSocket.Stop()
                                 ServerSocket = New TcpListener(MyServerIP, CInt(MyServerPort))
                             End If
                             ' ReuseAddress lets the rebuilt listener bind the same address and
@@ -438,6 +439,9 @@ Public Class TelnetServer
                                     End While
                                 End SyncLock
                             Else
+                                ' Readable with nothing to read means the client has closed the
+                                ' link; closing this end ends the loop, so the next client is served.
+                                If ServerClientConn.Client.Poll(0, SelectMode.SelectRead) Then ServerClientConn.Close()
                             End If
                         Else
                             nn = nn

@@ -121,16 +121,17 @@ Public Class TornetoModel
         ' the Try.
         If (rm.ComPorts IsNot Nothing) And (Me.ComPorts IsNot Nothing) Then
             cp = rm.ComPorts.Item(0)
-            ' All port fields share one Try, so an exception from any of them (for example
-            ' HardwareFlowControl being Nothing) leaves that field and every later one unchanged.
-            ' The fields already assigned keep their new values.
+            ' HardwareFlowControl and CTSthreshold may be Nothing, and are copied only when both
+            ' sides have them. All port fields share one Try, so an exception from any of them
+            ' leaves that field and every later one unchanged; the fields already assigned keep
+            ' their new values.
             Try
                 If cp IsNot Nothing Then
                     ComPorts.Item(0).BaudRate.Value = cp.BaudRate.Value
                     ComPorts.Item(0).CDOperation.Value = cp.CDOperation.Value
                     ComPorts.Item(0).Descr = cp.Descr
                     ComPorts.Item(0).Echo.Value = cp.Echo.Value
-                    ComPorts.Item(0).HardwareFlowControl.Value = cp.HardwareFlowControl.Value
+                    If (ComPorts.Item(0).HardwareFlowControl IsNot Nothing) And (cp.HardwareFlowControl IsNot Nothing) Then ComPorts.Item(0).HardwareFlowControl.Value = cp.HardwareFlowControl.Value
                     ComPorts.Item(0).IOmode.Value = cp.IOmode.Value
                     ComPorts.Item(0).NumDataBits.Value = cp.NumDataBits.Value
                     ComPorts.Item(0).Parity.Value = cp.Parity.Value

@@ -74,6 +74,16 @@ Public Class CommandModeTests
             Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.IDLE))
             Assert.True(link.Discover())
             Assert.Equal("1804517", link.Form.SerialBox.Text)
+            ' When the radio leaves, the listener is rebuilt, not added to, and the next caller is served.
+            Dim server As TelnetServer = link.Form.MyCommPipe.MyTelnetServer
+            link.Radio.Kill()
+            Assert.True(RadioHarness.Pump(Function() server.RemoteIPaddress = ""))
+            RadioHarness.Pump(Function() False, 1)
+            Dim sockets = IO.File.ReadAllLines("/proc/net/tcp").Select(Function(l) l.Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
+            Assert.Equal(1, sockets.Count(Function(f) f(1).EndsWith(":" & port.ToString("X4")) AndAlso f(3) = "0A"))    ' 0A: listening
+            Using caller As New Net.Sockets.TcpClient(TelnetServer.FindMyIPv4List()(0), port)
+                Assert.True(RadioHarness.Pump(Function() server.RemoteIPaddress <> ""))
+            End Using
         End Using
     End Sub
 
@@ -262,6 +272,11 @@ Public Class CommandModeTests
             f.LowBalance.Focus()
             f.LowBalance.Value = 7
             Assert.True(RadioHarness.Pump(Function() Took(link, "ATRL 7")))
+            ' A fix time that is no number is asked for again, and nothing is sent.
+            f.atctFixTime.Text = ""
+            RadioHarness.AnswerDialog("OK")
+            f.resetATCTButton.PerformClick()
+            Assert.False(Took(link, "ATCT 60000"))
             f.atctFixTime.Text = "50"
             f.resetATCTButton.PerformClick()
             Assert.True(RadioHarness.Pump(Function() Took(link, "ATCT 60000")))
@@ -291,6 +306,11 @@ Public Class CommandModeTests
             Assert.Matches("ATIO</Command>\s*<Value>0<", IO.File.ReadAllText(path))
             Assert.Matches("ATNB</Command>\s*<Value>0<", IO.File.ReadAllText(path))
         End Using
+        ' A file without hardware flow control still brings the port settings after it.
+        Dim xml As String = IO.File.ReadAllText(path)
+        xml = Text.RegularExpressions.Regex.Replace(xml, "<HardwareFlowControl>[\s\S]*?</HardwareFlowControl>", "")
+        xml = Text.RegularExpressions.Regex.Replace(xml, "(ATNB</Command>\s*<Value>)0<", "${1}2<")
+        IO.File.WriteAllText(path, xml)
         Using link As New RadioHarness()
             Assert.NotEqual("BEEF", link.Form.MyIDBox.Text)
             ' What ToolStripMenuItem2 calls with the file the dialog returns.
@@ -298,6 +318,7 @@ Public Class CommandModeTests
             Assert.Equal("BEEF", link.Form.MyIDBox.Text)
             Assert.Equal(3D, link.Form.GroupNum.Value)
             Assert.Equal("152.125", link.Form.FreqTree.Nodes(1).Nodes(0).Text)
+            Assert.Equal("2", CurrentRadio.ComPorts(0).Parity.Value)
         End Using
         IO.File.Delete(path)
     End Sub
