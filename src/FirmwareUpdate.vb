@@ -415,7 +415,9 @@ Public Class FirmwareUpdate
                         Case BOOTLOADERS.BOOT_NONE
                             BootloaderState = BootStates.GOTO_IDLE
                         Case BOOTLOADERS.BOOT_2012
-                            If MyBootThread Is Nothing OrElse Not MyBootThread.IsAlive Then
+                            ' A burst starts on the first tick in this state; a later tick that
+                            ' finds it finished falls back below instead of starting another.
+                            If MyBootThread Is Nothing OrElse (MsInState = 0 And Not MyBootThread.IsAlive) Then
                                 ' Sends wake bursts for about three seconds. WakeCount is
                                 ' CInt(3000 / 70) = CInt(42.86) = 43 rounds. Each round writes
                                 ' WakeString twice and two carriage returns, then waits until 70

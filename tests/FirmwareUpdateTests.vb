@@ -33,16 +33,22 @@ Public Class FirmwareUpdateTests
         IO.File.Delete(received)
     End Sub
 
+    ''' <summary>Goes on line as OnLineButton does, then starts the update with the file.</summary>
+    Private Shared Function StartOnLine(ByVal link As RadioHarness, ByVal image As String) As FirmwareUpdate
+        link.Form.OnLineButton.PerformClick()
+        Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.COMOPEN_BUT_OFFLINE))
+        Dim fw As FirmwareUpdate = link.Form.MyFirmwareUpdate
+        fw.Show()
+        fw.GetBinaryFile(image)
+        fw.Button3.PerformClick()
+        Return fw
+    End Function
+
     <Fact>
     Public Sub StopDuringTransferCancelsAndReturnsToIdle()
         Dim image As String = MakeImage(300000)
         Using link As New RadioHarness()
-            link.Form.OnLineButton.PerformClick()
-            Assert.True(RadioHarness.Pump(Function() ComState = csSTATE.COMOPEN_BUT_OFFLINE))
-            Dim fw As FirmwareUpdate = link.Form.MyFirmwareUpdate
-            fw.Show()
-            fw.GetBinaryFile(image)
-            fw.Button3.PerformClick()
+            Dim fw As FirmwareUpdate = StartOnLine(link, image)
             Assert.True(RadioHarness.Pump(Function() fw.MyXmodem.TotalBlocksSent >= 2, 30))
             fw.StopButton.PerformClick()
             Assert.True(RadioHarness.Pump(Function() Not fw.StopButton.Enabled AndAlso Not fw.MyXmodem.TransferInProgress))
@@ -51,6 +57,19 @@ Public Class FirmwareUpdateTests
             Assert.True(RadioHarness.Pump(Function() link.Log.ToArray().Any(Function(l) l.Contains("sender cancelled")), 3))
             fw.Close()
         End Using
+        ' A radio that never answers: after one wake burst the update goes back to command mode.
+        Dim silent As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        silent.Start()
+        Using link As New RadioHarness()
+            HostPortNumber = CType(silent.LocalEndpoint, Net.IPEndPoint).Port
+            Dim fw As FirmwareUpdate = StartOnLine(link, image)
+            Assert.True(RadioHarness.Pump(Function() fw.BootloaderState = FirmwareUpdate.BootStates.WAKEBOOTLOADER))
+            Assert.True(RadioHarness.Pump(Function() fw.BootloaderState = FirmwareUpdate.BootStates.PUTINCOMMANDMODE, 6))
+            fw.StopButton.PerformClick()
+            Assert.True(RadioHarness.Pump(Function() fw.BootloaderState = FirmwareUpdate.BootStates.IDLE))
+            fw.Close()
+        End Using
+        silent.Stop()
         IO.File.Delete(image)
     End Sub
 
