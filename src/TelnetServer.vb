@@ -337,12 +337,8 @@ Public Class TelnetServer
                             Dim servend As String = ""
 
                             servend = MyServerIP.ToString
-                            If ServerSocket Is Nothing Then
-                                ServerSocket = New TcpListener(MyServerIP, CInt(MyServerPort))
-                            Else
-                                ServerSocket.Stop()
-                                ServerSocket = New TcpListener(MyServerIP, CInt(MyServerPort))
-                            End If
+                            If ServerSocket IsNot Nothing Then ServerSocket.Stop()
+                            ServerSocket = New TcpListener(MyServerIP, CInt(MyServerPort))
                             ' ReuseAddress lets the rebuilt listener bind the same address and
                             ' port again on the next pass.
                             ServerSocket.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)

@@ -717,7 +717,6 @@ Public Class WMXform
         Dim NewWMX As WMSpacket = New WMSpacket()
         Dim WMXarray() As Char = New Char(MAX_WMX_LEN) {}
         Dim BinaryText() As Char = New Char(500) {}
-        Dim ByteCount As Integer
         Dim EndOfMessage As Boolean
         Dim b As Byte
         Dim IsHEXbytes As Boolean = False
@@ -891,8 +890,6 @@ Public Class WMXform
         If L = 0 Then Return 0
         If Not CurrentRadio.Crypto Is Nothing Then         'Crypto is expressed as ASCII from the Supervisor
             If CurrentRadio.Crypto.Value = 1 Then
-                EncryptIfNeeded = L
-
                 If EncryptIfNeeded < 16 Then
                     For i = L + 1 To 16
                         Try
